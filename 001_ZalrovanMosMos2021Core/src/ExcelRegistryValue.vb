@@ -1,0 +1,57 @@
+''' <summary>
+''' Excel の <see cref="IRegistryValue" /> を表現します。
+''' </summary>
+''' <typeparam name="T"><see cref="Me" /> の値の型を指定します。</typeparam>
+Public Class ExcelRegistryValue(Of T)
+    Inherits AbstractRegistry(Of T)
+
+    ''' <summary>
+    ''' VBAWarnings and AccessVBOM both live under this Excel Security key.
+    ''' </summary>
+    Private Const SecurityKey As String =
+        "Software\Microsoft\Office\16.0\Excel\Security"
+    Private Shared values As Dictionary(Of String, ExcelRegistryValue(Of T)) =
+        New Dictionary(Of String, ExcelRegistryValue(Of T))()
+
+    Private Sub New(key As String, name As String)
+        MyBase.New(key, name)
+    End Sub
+
+    Private Shared Function GetRegistryValue(name As String) As ExcelRegistryValue(Of T)
+        Return GetRegistryValue(SecurityKey, name)
+    End Function
+
+    Private Shared Function GetRegistryValue(key As String, name As String) As ExcelRegistryValue(Of T)
+        name = ToPropertyName(name)
+        ' The cache is keyed by the converted name, not by key, so the key of the first
+        ' request for a name wins.
+        If Not values.ContainsKey(name) Then
+            Dim newValue As ExcelRegistryValue(Of T) = New ExcelRegistryValue(Of T)(key, name)
+            values.Add(name, newValue)
+        End If
+        Return values(name)
+    End Function
+
+    ''' <summary>
+    ''' VBAWarnings を表現します。
+    ''' </summary>
+    ''' <returns><see cref="ExcelRegistryValue(Of T)" />。</returns>
+    Public Shared ReadOnly Property VBAWarnings As ExcelRegistryValue(Of T)
+        Get
+            ' Inside a getter the current method is the accessor, named get_VBAWarnings.
+            ' ToPropertyName receives that name, and renaming the property changes the value
+            ' name used.
+            Return GetRegistryValue(SecurityKey, Reflection.MethodBase.GetCurrentMethod().Name)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' AccessVBOM を表現します。
+    ''' </summary>
+    ''' <returns><see cref="ExcelRegistryValue(Of T)" />。</returns>
+    Public Shared ReadOnly Property AccessVBOM As ExcelRegistryValue(Of T)
+        Get
+            Return GetRegistryValue(SecurityKey, Reflection.MethodBase.GetCurrentMethod().Name)
+        End Get
+    End Property
+End Class

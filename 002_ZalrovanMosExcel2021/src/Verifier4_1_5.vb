@@ -1,0 +1,34 @@
+Imports DocumentFormat.OpenXml.Spreadsheet
+Imports Zalrovan.Mos.Mos2021.Core
+Imports DocumentFormat.OpenXml.Drawing.Charts
+
+Public Class Verifier4_1_5
+    Inherits AbstractSpreadsheetVerifier
+
+    Private Const TargetSheetName As String = "成績グラフ"
+
+    Protected Overrides Function VerifyInner() As Boolean
+        Dim workSheetIndex = WorkDocument.GetSheetIndex(TargetSheetName)
+        Dim answerSheetIndex = AnswerDocument.GetSheetIndex(TargetSheetName)
+
+        ' Only the first category axis and the first value axis on each sheet are compared.
+        Dim workCategoryAxis = WorkDocument.GetCategoryAxises(workSheetIndex).FirstOrDefault
+        Dim workValueAxis = WorkDocument.GetValueAxis(workSheetIndex).FirstOrDefault
+        Dim answerCategoryAxis = AnswerDocument.GetCategoryAxises(answerSheetIndex).FirstOrDefault
+        Dim answerValueAxis = AnswerDocument.GetValueAxis(answerSheetIndex).FirstOrDefault
+
+
+        ' The orientation decides whether the categories run in normal or reversed order.
+        If Not workCategoryAxis.Scaling.Orientation.Val.Value = answerCategoryAxis.Scaling.Orientation.Val.Value Then Return False
+
+        If Not workValueAxis.AxisPosition.Val.Value = answerValueAxis.AxisPosition.Val.Value Then Return False
+
+        ' MinAxisValue is cast to DoubleType to read its value. The minimum must match
+        ' exactly, with no tolerance.
+        If Not CType(workValueAxis.Scaling.MinAxisValue, DocumentFormat.OpenXml.Drawing.Charts.DoubleType).Val.Value = CType(answerValueAxis.Scaling.MinAxisValue, DocumentFormat.OpenXml.Drawing.Charts.DoubleType).Val.Value Then Return False
+
+        Return True
+    End Function
+
+
+End Class

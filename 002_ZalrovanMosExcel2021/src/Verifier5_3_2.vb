@@ -1,0 +1,25 @@
+Imports Zalrovan.Mos.Mos2021.Core
+
+Public Class Verifier5_3_2
+	Inherits AbstractSpreadsheetVerifier
+
+	Private Const TargetSheetName As String = "優勝記録"
+
+	''' <summary>問題に取り組む部分の検証</summary>
+	Protected Overrides Function VerifyInner() As Boolean
+
+		Dim workSheetIndex As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
+		Dim answerSheetIndex As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
+		If workSheetIndex < 0 Then
+			Return False
+		End If
+
+		' The text of the block F7 through I34 must match the model answer.
+		If Not IsSameString(workSheetIndex, answerSheetIndex, 7, "F", 34, "I", SheetIndexType.Individual) Then
+			Return False
+		End If
+
+		Return True
+	End Function
+
+End Class
