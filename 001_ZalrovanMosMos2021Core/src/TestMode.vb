@@ -1,0 +1,7 @@
+''' <summary>
+''' 試験の実施モードです。
+''' </summary>
+Public Enum TestMode
+    Practice
+    Real
+End Enum

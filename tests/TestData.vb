@@ -1,0 +1,12 @@
+''' <summary>
+''' Loads the small content data set that the tests share.
+''' </summary>
+Friend Module TestData
+
+    Friend Function LoadDataSet() As MosDataSet
+        Dim ds As New MosDataSet()
+        ds.ReadXml(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "MosDataSet.xml"))
+        Return ds
+    End Function
+
+End Module
