@@ -488,6 +488,7 @@ Partial Public Class MosDataSet
         Private columnProjectId As Global.System.Data.DataColumn
         Private columnSectionId As Global.System.Data.DataColumn
         Private columnNumber As Global.System.Data.DataColumn
+        Private columnName As Global.System.Data.DataColumn
 
         Public Sub New()
             MyBase.New
@@ -537,6 +538,12 @@ Partial Public Class MosDataSet
             End Get
         End Property
 
+        Public ReadOnly Property NameColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnName
+            End Get
+        End Property
+
         <Global.System.ComponentModel.Browsable(false)>
         Public ReadOnly Property Count() As Integer
             Get
@@ -577,6 +584,7 @@ Partial Public Class MosDataSet
             Me.columnProjectId = MyBase.Columns("ProjectId")
             Me.columnSectionId = MyBase.Columns("SectionId")
             Me.columnNumber = MyBase.Columns("Number")
+            Me.columnName = MyBase.Columns("Name")
         End Sub
 
         Private Sub InitClass()
@@ -588,6 +596,8 @@ Partial Public Class MosDataSet
             MyBase.Columns.Add(Me.columnSectionId)
             Me.columnNumber = New Global.System.Data.DataColumn("Number", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnNumber)
+            Me.columnName = New Global.System.Data.DataColumn("Name", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnName)
             Me.Constraints.Add(New Global.System.Data.UniqueConstraint("Constraint1", New Global.System.Data.DataColumn() {Me.columnId}, true))
             Me.columnId.AllowDBNull = false
             Me.columnId.Unique = true
@@ -1608,6 +1618,15 @@ Partial Public Class MosDataSet
             End Get
             Set
                 Me(Me.tableTask.NumberColumn) = value
+            End Set
+        End Property
+
+        Public Property Name() As String
+            Get
+                Return CType(Me(Me.tableTask.NameColumn),String)
+            End Get
+            Set
+                Me(Me.tableTask.NameColumn) = value
             End Set
         End Property
 
