@@ -113,7 +113,7 @@ Public Class SectionPanel
         ' leaves earlier bars in place.
         Dim location = New Point(BarsAreaLocation.X, BarsAreaLocation.Y)
 
-        For Each section In sectionRows
+        For Each section As SectionRow In sectionRows
             Dim bar = NewSectionBar(TestResult.TestRow, section, location)
 
             AddHandler bar.StudyButton_Clicked, AddressOf StudyButton_Click
@@ -159,7 +159,7 @@ Public Class SectionPanel
         Dim taskResults = New Dictionary(Of TaskRow, Boolean) '  <タスクマスタ, 成否>の辞書
         ' A task counts as solved only if every one of its result rows succeeded. Rows for the
         ' same task share one TaskRow key, so the task gets a single entry.
-        For Each taskResult In result.GetTaskResultRows()
+        For Each taskResult As TaskResultRow In result.GetTaskResultRows()
             If (taskResult.TaskRow Is Nothing) Then
                 Continue For
             End If
@@ -180,7 +180,7 @@ Public Class SectionPanel
         Dim successCounts = New Dictionary(Of Integer, Integer)
 
         ' セクションバーの生成
-        For Each taskResult In taskResults
+        For Each taskResult As KeyValuePair(Of TaskRow, Boolean) In taskResults
             ' Each task is counted once in its section. For example, tasks solved, solved and
             ' unsolved give Value 2 and MaxValue 3.
             Dim task = taskResult.Key
@@ -210,7 +210,7 @@ Public Class SectionPanel
         Next
 
         ' 各セクションバーに値を設定する
-        For Each section In Sections
+        For Each section As SectionRow In Sections
             ' Sections with no task results show 0 of 0. ValidPoint is always 0 here.
             Dim sectionId = section.Id
             ' 部分正解を考慮しない、単純な説問正解数/説問数
