@@ -1,5 +1,4 @@
 Imports System.Linq
-Imports DocumentFormat.OpenXml.Packaging
 Imports DocumentFormat.OpenXml.Spreadsheet
 Imports Zalrovan.Mos.Mos2021.Core
 
