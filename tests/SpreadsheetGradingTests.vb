@@ -1,0 +1,55 @@
+Imports System.IO
+Imports ClosedXML.Excel
+Imports Zalrovan.Mos.Excel2021
+
+''' <summary>
+''' Grades Verifier classes end to end through isSuccess, as the program does, with a work workbook
+''' that follows the answer and one that does not.
+''' </summary>
+Public Class SpreadsheetGradingTests
+
+    Private Shared Function Save(sheetName As String, build As Action(Of IXLWorksheet)) As FileInfo
+        Dim file = New FileInfo(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx"))
+        Using book As New XLWorkbook()
+            book.AddWorksheet("表紙")
+            build(book.AddWorksheet(sheetName))
+            book.SaveAs(file.FullName)
+        End Using
+        Return file
+    End Function
+
+    ''' <summary>
+    ''' Grades the right and the wrong work workbook in Practice mode against the answer workbook.
+    ''' </summary>
+    Private Shared Function Grade(newVerifier As Func(Of AbstractVerifier), sheetName As String, answer As Action(Of IXLWorksheet), wrong As Action(Of IXLWorksheet)) As Boolean()
+        Dim task = TestData.LoadDataSet().Task.First()
+        Dim files = {Save(sheetName, answer), Save(sheetName, answer), Save(sheetName, wrong)}
+        ' The answer file of the task, as FileUtility.GetAnswerFileInfo(task) gives it.
+        FileUtility.AnswerFile = files(0)
+        Try
+            Return files.Skip(1).Select(Function(f)
+                                            Using verifier = newVerifier()
+                                                Return verifier.isSuccess(task, f, New List(Of FileInfo), TestMode.Practice)
+                                            End Using
+                                        End Function).ToArray()
+        Finally
+            Array.ForEach(files, Sub(f) f.Delete())
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub ReturnReasonsTextMustMatchTheAnswer()
+        Dim fill = Function(text As String) Sub(s As IXLWorksheet) s.Range("A2:C9").Value = text
+        Assert.Equal({True, False}, Grade(Function() New Verifier4_3_3(), "返品理由", fill("破損"), fill("汚れ")))
+    End Sub
+
+    <Fact>
+    Public Sub CustomerTableMustHaveTheAnswersStyle()
+        Dim table = Function(theme As XLTableTheme) Sub(s As IXLWorksheet)
+                                                        s.Cell("A1").Value = "氏名" : s.Cell("A2").Value = "佐藤"
+                                                        s.Range("A1:A2").CreateTable().Theme = theme
+                                                    End Sub
+        Assert.Equal({True, False}, Grade(Function() New Verifier1_1_1(), "顧客リスト", table(XLTableTheme.TableStyleMedium9), table(XLTableTheme.TableStyleLight1)))
+    End Sub
+
+End Class
