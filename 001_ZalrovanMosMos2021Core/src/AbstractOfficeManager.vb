@@ -243,8 +243,9 @@ Public MustInherit Class AbstractOfficeManager
         Dim t As Type = Nothing
         Try
             ' GetTypeFromProgID returns Nothing for an unregistered ProgID, and any exception
-            ' is also read as not installed. Only the registration is checked.
-            t = Type.GetTypeFromProgID(Me.ApplicationProgID)
+            ' is also read as not installed. Only the registration is checked. Mono has no COM
+            ' registry, so there a class that CreateObject makes for the ProgID counts.
+            t = If(Type.GetType("Mono.Runtime") Is Nothing, Type.GetTypeFromProgID(Me.ApplicationProgID), CreateObject(Me.ApplicationProgID).GetType())
         Catch ex As Exception
 
         End Try
