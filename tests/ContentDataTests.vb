@@ -21,7 +21,7 @@ Public Class ContentDataTests
         Assert.Equal({1, 2, 3, 4, 5, 6, 7}, random.Projects.Select(Function(p) p.Number))
     End Sub
 
-    <Fact(Skip:="The Verifier classes compile with AbstractSpreadsheetVerifier (issue 5).")>
+    <Fact>
     Public Sub EveryTaskHasItsVerifierClassAndEveryVerifierClassItsTask()
         Dim ds = LoadShippedDataSet()
         Dim program = Reflection.Assembly.Load("ZalrovanMosExcel2021")

@@ -19,21 +19,24 @@ Public Class SpreadsheetGradingTests
     End Function
 
     ''' <summary>
-    ''' Grades the right and the wrong work workbook in Practice mode against the answer workbook.
+    ''' Grades the right and the wrong work workbook in Practice mode against the answer workbook,
+    ''' laid where FileUtility.GetAnswerFileInfo finds the answer of task 99-1-1.
     ''' </summary>
     Private Shared Function Grade(newVerifier As Func(Of AbstractVerifier), sheetName As String, answer As Action(Of IXLWorksheet), wrong As Action(Of IXLWorksheet)) As Boolean()
-        Dim task = TestData.LoadDataSet().Task.First()
-        Dim files = {Save(sheetName, answer), Save(sheetName, answer), Save(sheetName, wrong)}
-        ' The answer file of the task, as FileUtility.GetAnswerFileInfo(task) gives it.
-        FileUtility.AnswerFile = files(0)
+        Dim ds As New MosDataSet()
+        Dim test = ds.Test.NewTestRow() : test.Id = 99 : test.Number = 99 : ds.Test.AddTestRow(test)
+        Dim project = ds.Project.NewProjectRow() : project.Id = 991 : project.Number = 1 : project.TestRow = test : ds.Project.AddProjectRow(project)
+        Dim task = ds.Task.NewTaskRow() : task.Id = 9911 : task.Number = 1 : task.ProjectRow = project : ds.Task.AddTaskRow(task)
+        Dim answerFile = Save(sheetName, answer).CopyTo(FileUtility.GetSourceFileInfo("99-1-1_Answer.xlsx").FullName, True)
+        Dim files = {Save(sheetName, answer), Save(sheetName, wrong)}
         Try
-            Return files.Skip(1).Select(Function(f)
-                                            Using verifier = newVerifier()
-                                                Return verifier.isSuccess(task, f, New List(Of FileInfo), TestMode.Practice)
-                                            End Using
-                                        End Function).ToArray()
+            Return files.Select(Function(f)
+                                    Using verifier = newVerifier()
+                                        Return verifier.isSuccess(task, f, New List(Of FileInfo), TestMode.Practice)
+                                    End Using
+                                End Function).ToArray()
         Finally
-            Array.ForEach(files, Sub(f) f.Delete())
+            Array.ForEach(files.Concat({answerFile}).ToArray(), Sub(f) f.Delete())
         End Try
     End Function
 

@@ -13,7 +13,7 @@ Public Class Verifier2_2_3
 
     Protected Overrides Function VerifyInner() As Boolean
 
-        Dim RegistoryInfo As RegistoryInfo(Of Integer) = Excel2021Registry(Of Integer).QuickAccessToolbarStyle.GetRegistoryInfo()
+        Dim RegistoryInfo As RegistoryInfo(Of Integer) = ExcelRegistry(Of Integer).QuickAccessToolbarStyle.GetRegistoryInfo()
         Dim fileSaveAsPdfOrXpsVisibled As Boolean
 
         If RegistoryInfo.HasKey = False Then
