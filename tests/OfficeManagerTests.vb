@@ -53,8 +53,10 @@ Public Class OfficeManagerTests
     End Sub
 
     <Fact>
-    Public Sub RtlGetVersionGivesTheWindowsVersionOfTheLayer()
+    Public Sub OsVersionCheckPassesOnTheWindowsVersionOfTheLayer()
+        ' Checked first, so that a broken stand-in fails here rather than behind the checker's message box.
         Assert.Equal(New Version(10, 0), NtDllAPIUtility.GetOsVersionByRtlGetVersion())
+        Assert.True(OsVersionChecker.CompatibilityCheck())
     End Sub
 
 End Class

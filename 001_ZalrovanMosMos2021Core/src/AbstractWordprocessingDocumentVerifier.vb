@@ -403,4 +403,11 @@ Public MustInherit Class AbstractWordprocessingDocumentVerifier
     End Function
 #End Region
 
+    ''' <summary>
+    ''' 3 番目の引数に Nothing を渡す比較を、AbstractVerifier の既定値なしの比較に向けます。
+    ''' </summary>
+    Protected Shadows Function IsSameVal_OpenXmlSimpleType(Of T As DocumentFormat.OpenXml.OpenXmlSimpleType)(arg0 As T, arg1 As T, Optional defaultValue As String = Nothing) As Boolean
+        Return MyBase.IsSameVal_OpenXmlSimpleType(arg0, arg1, defaultValue)
+    End Function
+
 End Class

@@ -20,4 +20,14 @@ Public Class TestManager
     ''' </summary>
     Public Property DebugFilePath As FileInfo
 
+    ''' <summary>
+    ''' 実施中の試験内容。
+    ''' </summary>
+    Public Property CurrentTestContent As ITestContent
+
+    ''' <summary>
+    ''' コースの試験科目。既定は Excel です。
+    ''' </summary>
+    Public Property CourseApplication As CourseApplication
+
 End Class
