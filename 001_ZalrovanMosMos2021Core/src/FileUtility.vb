@@ -7,8 +7,8 @@ Imports System.IO
 ''' Content shipped with the program lies in the Content folder beside it: the data set
 ''' (MosDataSet.xml), the page transforms (MarkResult.xslt, Instruction.xslt) and the workbooks of
 ''' each project, named by test, project and task number: "1-2.xlsx" is the start workbook of
-''' project 2 of test 1, "1-2-3_Answer.xlsx" the answer of its task 3 (Practice mode) and
-''' "1-2_Answer.xlsx" the answer of the whole project (Real mode). What the program writes lies
+''' project 2 of test 1, "1-2-3_Answer.xlsx" the answer of its task 3 (Practice mode; where a task has none, the
+''' project's) and "1-2_Answer.xlsx" the answer of the whole project (Real mode). What the program writes lies
 ''' under the user's local application data, in a folder named after the program.
 ''' </remarks>
 Public Class FileUtility
@@ -70,10 +70,11 @@ Public Class FileUtility
     End Function
 
     ''' <summary>
-    ''' 練習モードで問題の採点に使う正解のブック
+    ''' 練習モードで問題の採点に使う正解のブック。問題に専用のブックがなければプロジェクトの正解のブックです。
     ''' </summary>
     Public Shared Function GetAnswerFileInfo(task As MosDataSet.TaskRow) As FileInfo
-        Return GetWorkbookFileInfo(String.Format("{0}-{1}-{2}_Answer", task.ProjectRow.TestRow.Number, task.ProjectRow.Number, task.Number))
+        Return If(GetWorkbookFileInfo(String.Format("{0}-{1}-{2}_Answer", task.ProjectRow.TestRow.Number, task.ProjectRow.Number, task.Number)),
+                  GetLastAnswerFileInfo(task))
     End Function
 
     ''' <summary>

@@ -10,6 +10,7 @@ Partial Public Class MosDataSet
         Private columnTaskId As Global.System.Data.DataColumn
         Private columnNumber As Global.System.Data.DataColumn
         Private columnItemStyle As Global.System.Data.DataColumn
+        Private columnText As Global.System.Data.DataColumn
 
         Public Sub New()
             MyBase.New
@@ -53,6 +54,12 @@ Partial Public Class MosDataSet
             End Get
         End Property
 
+        Public ReadOnly Property TextColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnText
+            End Get
+        End Property
+
         <Global.System.ComponentModel.Browsable(false)>
         Public ReadOnly Property Count() As Integer
             Get
@@ -88,6 +95,7 @@ Partial Public Class MosDataSet
             Me.columnTaskId = MyBase.Columns("TaskId")
             Me.columnNumber = MyBase.Columns("Number")
             Me.columnItemStyle = MyBase.Columns("ItemStyle")
+            Me.columnText = MyBase.Columns("Text")
         End Sub
 
         Private Sub InitClass()
@@ -97,6 +105,8 @@ Partial Public Class MosDataSet
             MyBase.Columns.Add(Me.columnNumber)
             Me.columnItemStyle = New Global.System.Data.DataColumn("ItemStyle", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnItemStyle)
+            Me.columnText = New Global.System.Data.DataColumn("Text", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnText)
         End Sub
 
         Public Function NewAnswerMethodRow() As AnswerMethodRow
@@ -1460,6 +1470,15 @@ Partial Public Class MosDataSet
             End Get
             Set
                 Me(Me.tableAnswerMethod.ItemStyleColumn) = value
+            End Set
+        End Property
+
+        Public Property Text() As String
+            Get
+                Return CType(Me(Me.tableAnswerMethod.TextColumn),String)
+            End Get
+            Set
+                Me(Me.tableAnswerMethod.TextColumn) = value
             End Set
         End Property
     End Class
