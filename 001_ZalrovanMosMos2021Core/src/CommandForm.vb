@@ -158,10 +158,10 @@ Public Class CommandForm
         ' HWND_NOTOPMOST clears the TopMost set in the designer. NOACTIVATE leaves focus in the
         ' Office application, and NOMOVE and NOSIZE keep the bar where it is.
         User32APIUtility.SetWindowPos(Me.Handle, User32APIUtility.HWND_NOTOPMOST, 0, 0, 0, 0,
-                                      User32APIUtility.SetWindowPosFlags.SWP_SHOWWINDOW Or
-                                      User32APIUtility.SetWindowPosFlags.SWP_NOACTIVATE Or
-                                      User32APIUtility.SetWindowPosFlags.SWP_NOMOVE Or
-                                      User32APIUtility.SetWindowPosFlags.SWP_NOSIZE)
+                                      User32APIUtility.SetWindowPosFlags.SHOWWINDOW Or
+                                      User32APIUtility.SetWindowPosFlags.NOACTIVATE Or
+                                      User32APIUtility.SetWindowPosFlags.NOMOVE Or
+                                      User32APIUtility.SetWindowPosFlags.NOSIZE)
         Application.DoEvents()
         Me.Refresh()
     End Sub
