@@ -3,7 +3,8 @@ Imports System.IO
 ''' <summary>
 ''' Grades every task whose project ships its workbooks, as the program does: each task's Verifier
 ''' passes on the answer workbook and fails on the project's start workbook, in Practice mode against
-''' the task's answer and in Real mode against the project's.
+''' the task's answer and in Real mode against the project's. The Verifiers named in
+''' Data/ContentGradingExceptions.txt (name, tab, reason) check something other than the workbooks and are skipped.
 ''' </summary>
 Public Class ContentGradingTests
 
@@ -13,9 +14,11 @@ Public Class ContentGradingTests
         ds.ReadXml(FileUtility.GetSourceFileInfo("MosDataSet.xml").FullName)
         Dim program = GetType(Zalrovan.Mos.Excel2021.Verifier1_1_1).Assembly
         Dim failures As New List(Of String)
+        Dim exceptions = File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "ContentGradingExceptions.txt")).Select(Function(l) l.Split(ControlChars.Tab)(0)).ToList()
 
         For Each task In ds.Task.Where(Function(t) FileUtility.GetProjectFileInfo(t.ProjectRow) IsNot Nothing)
             Dim name = String.Format("Verifier{0}_{1}_{2}", task.ProjectRow.TestRow.Number, task.ProjectRow.Number, task.Number)
+            If exceptions.Contains(name) Then Continue For
             Dim start = FileUtility.GetProjectFileInfo(task.ProjectRow)
             For Each graded In {(TestMode.Practice, FileUtility.GetAnswerFileInfo(task)), (TestMode.Real, FileUtility.GetLastAnswerFileInfo(task))}
                 For Each work In {(graded.Item2, True), (start, False)}
