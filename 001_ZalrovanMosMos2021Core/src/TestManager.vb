@@ -30,4 +30,11 @@ Public Class TestManager
     ''' </summary>
     Public Property CourseApplication As CourseApplication
 
+    ''' <summary>
+    ''' メイン画面で選ばれた試験を始めます。
+    ''' </summary>
+    Public Sub StartTest(content As ITestContent)
+        CurrentTestContent = content
+    End Sub
+
 End Class

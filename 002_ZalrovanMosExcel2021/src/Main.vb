@@ -10,7 +10,7 @@ Public Class Main
     Public Shared Sub Main()
         ' The count includes this process, so more than one means another instance is already
         ' running. This exit is outside the Try, so Office is not quit.
-        If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
+        If GetRunningInstanceCount() > 1 Then
             MessageBox.Show(My.Resources.MessageDoubleBoot, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
@@ -51,6 +51,26 @@ Public Class Main
             QuitOfficeApplications()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Mono names this process after the program but every other one after the runtime (mono-sgen),
+    ''' so there the others are the runtime's processes with the program file in their command line.
+    ''' </summary>
+    Private Shared Function GetRunningInstanceCount() As Integer
+        Dim current = Process.GetCurrentProcess
+        If Type.GetType("Mono.Runtime") Is Nothing Then Return Process.GetProcessesByName(current.ProcessName).Length
+        Dim exe = Path.GetFileName(Application.ExecutablePath)
+        Dim runtime = Path.GetFileNameWithoutExtension(current.MainModule.FileName)
+        Return 1 + Process.GetProcessesByName(runtime).Count(Function(p) p.Id <> current.Id AndAlso IsStartedFrom(p, exe))
+    End Function
+
+    Private Shared Function IsStartedFrom(p As Process, exe As String) As Boolean
+        Try
+            Return File.ReadAllText(String.Format("/proc/{0}/cmdline", p.Id)).Split(ControlChars.NullChar).Any(Function(a) Path.GetFileName(a) = exe)
+        Catch ex As IOException
+            Return False
+        End Try
+    End Function
 
     Private Shared Sub QuitOfficeApplications()
         OfficeManagerFactory.Quit()

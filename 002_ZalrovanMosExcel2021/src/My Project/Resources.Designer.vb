@@ -133,11 +133,20 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to instruction_{0}_{1}.html.
+        '''  Looks up a localized string similar to Instruction.xslt.
         '''</summary>
         Friend ReadOnly Property InstructionBase() As String
             Get
                 Return ResourceManager.GetString("InstructionBase", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to MOS模擬テスト Excel 2021.
+        '''</summary>
+        Friend ReadOnly Property MainForm_Text() As String
+            Get
+                Return ResourceManager.GetString("MainForm_Text", resourceCulture)
             End Get
         End Property
 
