@@ -23,7 +23,9 @@ Friend Module ProgramDomain
     End Sub
 
     ''' <summary>
-    ''' Runs body in the program's domain and returns its result, which must be serializable.
+    ''' Runs body in the program's domain and returns its result, which must be serializable. It runs
+    ''' on a thread of its own: under Mono the test runner's threads have too little stack for the
+    ''' windows, and the host dies of a stack overflow.
     ''' </summary>
     Friend Function Run(Of T)(body As Func(Of T)) As T
         Dim thread As New Threading.Thread(Sub()

@@ -55,7 +55,7 @@ Partial Class SettingsForm
         Me.BrowseButton.Name = "BrowseButton"
         Me.BrowseButton.Size = New System.Drawing.Size(90, 32)
         Me.BrowseButton.TabIndex = 2
-        Me.BrowseButton.Text = "参照..."
+        Me.BrowseButton.Text = "参照"
         '
         'UserNameLabel
         '
