@@ -6,12 +6,18 @@ Imports System.Reflection
 Public Class LogUtility
 
     ''' <summary>
+    ''' One log for every thread: My.Application.Log gives each thread its own, and under Mono the
+    ''' first one keeps the log file open against the others.
+    ''' </summary>
+    Private Shared ReadOnly Log As New Microsoft.VisualBasic.Logging.Log()
+
+    ''' <summary>
     ''' ログにエントリを書き込みます。
     ''' </summary>
     Public Shared Sub WriteEntry(source As MethodBase, comment As String, eventType As TraceEventType)
         ' The entry reads "DeclaringType.Method : comment", for example
         ' "MovieUtility.PlayMovie : text". A method with no declaring type makes this throw.
-        My.Application.Log.WriteEntry(String.Format("{0}.{1} : {2}", source.DeclaringType.Name, source.Name, comment), eventType)
+        Log.WriteEntry(String.Format("{0}.{1} : {2}", source.DeclaringType.Name, source.Name, comment), eventType)
     End Sub
 
     ''' <summary>
@@ -20,7 +26,7 @@ Public Class LogUtility
     Public Shared Sub WriteException(ex As Exception, eventType As TraceEventType, additionalInfo As String)
         ' The full exception text, stack trace included, is added after additionalInfo on a
         ' new line.
-        My.Application.Log.WriteException(ex, eventType, additionalInfo & vbCrLf & ex.ToString())
+        Log.WriteException(ex, eventType, additionalInfo & vbCrLf & ex.ToString())
     End Sub
 
 End Class
