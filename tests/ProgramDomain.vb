@@ -22,19 +22,40 @@ Friend Module ProgramDomain
         Next
     End Sub
 
+    Private ReadOnly Bodies As New Concurrent.BlockingCollection(Of Action)
+    Private Worker As Threading.Thread
+
     ''' <summary>
-    ''' Runs body in the program's domain and returns its result, which must be serializable. It runs
-    ''' on a thread of its own: under Mono the test runner's threads have too little stack for the
-    ''' windows, and the host dies of a stack overflow.
+    ''' Runs body in the program's domain and returns its result, which must be serializable. Every body runs on one
+    ''' thread of its own, the program's UI thread, as in the program, where the windows that outlive a body (the
+    ''' command bar) belong: under Mono the test runner's threads have too little stack for the windows, and the host
+    ''' dies of a stack overflow.
     ''' </summary>
     Friend Function Run(Of T)(body As Func(Of T)) As T
-        Dim thread As New Threading.Thread(Sub()
-                                               If Domain Is Nothing Then Start()
-                                               Domain.SetData("body", body)
-                                               Domain.DoCallBack(Sub() AppDomain.CurrentDomain.SetData("result", CType(AppDomain.CurrentDomain.GetData("body"), [Delegate]).DynamicInvoke()))
-                                           End Sub, 16 * 1024 * 1024)
-        thread.Start()
-        thread.Join()
+        If Worker Is Nothing Then
+            Worker = New Threading.Thread(Sub()
+                                              For Each queued In Bodies.GetConsumingEnumerable()
+                                                  queued()
+                                              Next
+                                          End Sub, 16 * 1024 * 1024) With {.IsBackground = True}
+            Worker.Start()
+        End If
+        Dim failure As Exception = Nothing
+        Using done As New Threading.ManualResetEventSlim()
+            Bodies.Add(Sub()
+                           Try
+                               If Domain Is Nothing Then Start()
+                               Domain.SetData("body", body)
+                               Domain.DoCallBack(Sub() AppDomain.CurrentDomain.SetData("result", CType(AppDomain.CurrentDomain.GetData("body"), [Delegate]).DynamicInvoke()))
+                           Catch ex As Exception
+                               failure = ex
+                           Finally
+                               done.Set()
+                           End Try
+                       End Sub)
+            done.Wait()
+        End Using
+        If failure IsNot Nothing Then Throw New InvalidOperationException("The body failed in the program's domain.", failure)
         Return CType(Domain.GetData("result"), T)
     End Function
 

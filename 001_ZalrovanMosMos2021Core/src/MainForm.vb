@@ -22,8 +22,10 @@ Public Class MainForm
         ReportPanel.DataSource = dataSource
         SectionPanel.DataSource = dataSource
         ' Newest first. Adding items leaves the list unselected, so no report opens yet.
-        ResultListBox.Items.AddRange((From r In dataSource.TestResult Order By r.Id Descending
-                                      Select New With {r.Id, .Text = String.Format("{0}  {1}点", r.TestRow.Name, r.Point)}).ToArray())
+        ResultListBox.Items.AddRange((From r In dataSource.TestResult Order By r.Id Descending Select NewResultItem(r)).ToArray())
+        ' The report's task and confirm buttons are answered by TestManager.
+        AddHandler ReportPanel.TaskButtonClicked, AddressOf TestManager.Instance.ReportPanel_TaskButtonClicked
+        AddHandler ReportPanel.ConfirmButtonClicked, AddressOf TestManager.Instance.ReportPanel_ConfirmButtonClicked
 
         ' The update information is read at start, before this window opens.
         Dim updateInfo = UpdateManager.Instance.UpdateInfo
@@ -34,6 +36,32 @@ Public Class MainForm
         End If
 
         ShowTests()
+    End Sub
+
+    Private WithEvents _testManager As TestManager = TestManager.Instance
+
+    Private Shared Function NewResultItem(r As MosDataSet.TestResultRow) As Object
+        Return New With {r.Id, .Text = String.Format("{0}  {1}点", r.TestRow.Name, r.Point)}
+    End Function
+
+    ''' <summary>
+    ''' A finished test's result joins the top of the list and opens.
+    ''' </summary>
+    Private Sub TestManager_TestEnded(sender As Object, testResultId As Integer) Handles _testManager.TestEnded
+        Activate()
+        If testResultId = 0 Then Return
+        ResultListBox.Items.Insert(0, NewResultItem(ReportPanel.DataSource.TestResult.FindById(testResultId)))
+        ResultListBox.SelectedIndex = 0
+    End Sub
+
+    Private Sub MainForm_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        _testManager = Nothing
+        RemoveHandler ReportPanel.TaskButtonClicked, AddressOf TestManager.Instance.ReportPanel_TaskButtonClicked
+        RemoveHandler ReportPanel.ConfirmButtonClicked, AddressOf TestManager.Instance.ReportPanel_ConfirmButtonClicked
+    End Sub
+
+    Private Sub ReportPanel_ViewSectionResultButtonClicked(sender As Object, e As ReportPanel.ViewSectionResultButtonClickedEventArgs) Handles ReportPanel.ViewSectionResultButtonClicked
+        SectionPanel.TestResultId = e.TestResultId
     End Sub
 
     Private Sub ShowTests()

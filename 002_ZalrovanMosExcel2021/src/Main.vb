@@ -72,7 +72,11 @@ Public Class Main
         End Try
     End Function
 
+    ''' <summary>
+    ''' Also gives back the settings that a test in progress changed.
+    ''' </summary>
     Private Shared Sub QuitOfficeApplications()
+        TestManager.Instance.RestoreSettings()
         OfficeManagerFactory.Quit()
     End Sub
 

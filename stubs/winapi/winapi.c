@@ -55,3 +55,4 @@ int32_t SetWindowLong(void *window, int32_t index, int32_t value) { return 0; }
 void *SetWindowLongPtr(void *window, int32_t index, void *value) { return NULL; }
 int32_t SetForegroundWindow(void *window) { return 0; }
 int32_t BringWindowToTop(void *window) { return 0; }
+int32_t SetWindowPos(void *window, void *insertAfter, int32_t x, int32_t y, int32_t cx, int32_t cy, uint32_t flags) { return 0; }
