@@ -82,21 +82,24 @@ Public Class TestManagerTests
     End Sub
 
     <Fact>
-    Public Sub RetryFromTheReportOpensThatTaskInPractice()
+    Public Sub RetryFromTheReportOpensThatTaskInPracticeWithItsProjectsCsvInDocuments()
         Dim opened = ProgramDomain.Run(Function()
                                            Dim ds = TestData.LoadDataSet()
+                                           Dim csv = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "中央町注文数.csv")
+                                           File.Delete(csv)
                                            Using form As New MainForm(ds)
                                                Dim panel = form.Controls.Find("ReportPanel", True).Single()
                                                TestManager.Instance.ReportPanel_TaskButtonClicked(panel, New TaskButtonClickEventArgs(ds.Task.FindById(121), TaskButtonClickType.Retry))
                                                Dim content = CType(TestManager.Instance.CurrentTestContent, PracticeTestContent)
                                                Dim seen = {content.CurrentTask.Id.ToString(), content.Tasks.Count.ToString(), (Excel16Manager.Instance.TargetFile.FullName = content.CurrentFile.FullName).ToString(),
-                                                           content.CurrentFile.Name, Bar().Controls.Find("FinishLinkLabel", True).Single().Text}
+                                                           content.CurrentFile.Name, Bar().Controls.Find("FinishLinkLabel", True).Single().Text,
+                                                           (File.ReadAllText(csv) = File.ReadAllText(FileUtility.GetSourceFileInfo("1-2_中央町注文数.csv").FullName)).ToString()}
                                                ClickLink("FinishLinkLabel", DialogResult.OK)
                                                Return seen
                                            End Using
                                        End Function)
 
-        Assert.Equal({"121", "1", "True", "1-2.xlsx", "採点"}, opened)
+        Assert.Equal({"121", "1", "True", "1-2.xlsx", "採点", "True"}, opened)
     End Sub
 
     <Fact>

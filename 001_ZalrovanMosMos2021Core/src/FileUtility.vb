@@ -70,6 +70,13 @@ Public Class FileUtility
     End Function
 
     ''' <summary>
+    ''' プロジェクトの追加のファイル (問題で取り込む CSV など): 「1-2_中央町注文数.csv」のようにプロジェクトの名前で始まる、正解のブック以外のファイル
+    ''' </summary>
+    Public Shared Function GetProjectExtraFileInfos(project As MosDataSet.ProjectRow) As IEnumerable(Of FileInfo)
+        Return New DirectoryInfo(ContentDirectory).GetFiles(String.Format("{0}-{1}_*", project.TestRow.Number, project.Number)).Where(Function(f) Not f.Name Like "*_Answer.*")
+    End Function
+
+    ''' <summary>
     ''' 練習モードで問題の採点に使う正解のブック。問題に専用のブックがなければプロジェクトの正解のブックです。
     ''' </summary>
     Public Shared Function GetAnswerFileInfo(task As MosDataSet.TaskRow) As FileInfo

@@ -237,7 +237,8 @@ Public Class TestManager
     ''' <summary>
     ''' プロジェクトの作業ファイルを開き、その問題文をコマンドバーに表示します。The settings workers of the test and of
     ''' the tasks back up and change their settings first (once a test); the startup workers then set up the opened
-    ''' application. A real test reopens a project with the application's settings it was left with.
+    ''' application. A real test reopens a project with the application's settings it was left with. The project's extra
+    ''' files (a CSV file that a task imports) are copied to the Documents folder, where its tasks look for them.
     ''' </summary>
     Private Sub OpenProject(project As MosDataSet.ProjectRow, tasks As IEnumerable(Of MosDataSet.TaskRow))
         Dim content = CurrentTestContent
@@ -245,6 +246,9 @@ Public Class TestManager
         names.ForEach(Sub(n) UseSettingsWorker(AssemblyUtility.GetSettingsWorker("SettingsWorker" & n)))
 
         content.CurrentFile = GetWorkFileInfo(project)
+        For Each extra In FileUtility.GetProjectExtraFileInfos(project)
+            extra.CopyTo(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), extra.Name.Substring(extra.Name.IndexOf("_"c) + 1)), True)
+        Next
         content.CurrentSubFiles = New List(Of FileInfo)
         Dim manager = CurrentOfficeManager
         Dim real = TryCast(content, RealTestContent)
