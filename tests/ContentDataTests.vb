@@ -1,14 +1,8 @@
 Public Class ContentDataTests
 
-    Private Shared Function LoadShippedDataSet() As MosDataSet
-        Dim ds As New MosDataSet()
-        ds.ReadXml(FileUtility.GetSourceFileInfo("MosDataSet.xml").FullName)
-        Return ds
-    End Function
-
     <Fact>
     Public Sub ShippedDataSetHoldsFiveMockTestsAndARandomOne()
-        Dim ds = LoadShippedDataSet()
+        Dim ds = TestData.LoadShippedDataSet()
 
         Assert.Equal({1, 2, 3, 4, 5}, ds.Test.Where(Function(t) Not t.IsRandomTest).Select(Function(t) t.Number))
         Assert.All(ds.Test.Where(Function(t) Not t.IsRandomTest), Sub(t) Assert.Equal(7, t.GetProjectRows().Length))
@@ -23,7 +17,7 @@ Public Class ContentDataTests
 
     <Fact>
     Public Sub EveryTaskHasItsVerifierClassAndEveryVerifierClassItsTask()
-        Dim ds = LoadShippedDataSet()
+        Dim ds = TestData.LoadShippedDataSet()
         Dim program = Reflection.Assembly.Load("ZalrovanMosExcel2021")
 
         Dim classNames = program.GetTypes().Select(Function(t) t.Name).Where(Function(n) n.StartsWith("Verifier"))

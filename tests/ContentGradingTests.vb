@@ -10,8 +10,7 @@ Public Class ContentGradingTests
 
     <Fact>
     Public Sub EveryTaskWithContentPassesOnItsAnswerAndFailsOnItsStartWorkbook()
-        Dim ds As New MosDataSet()
-        ds.ReadXml(FileUtility.GetSourceFileInfo("MosDataSet.xml").FullName)
+        Dim ds = TestData.LoadShippedDataSet()
         Dim program = GetType(Zalrovan.Mos.Excel2021.Verifier1_1_1).Assembly
         Dim failures As New List(Of String)
         Dim exceptions = File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "ContentGradingExceptions.txt")).Select(Function(l) l.Split(ControlChars.Tab)(0)).ToList()

@@ -6,29 +6,23 @@ Imports System.IO
 ''' </summary>
 Public Class StartTests
 
-    Private Shared Function LoadShippedDataSet() As MosDataSet
-        Dim ds As New MosDataSet()
-        ds.ReadXml(FileUtility.GetSourceFileInfo("MosDataSet.xml").FullName)
-        Return ds
-    End Function
-
     <Fact>
     Public Sub MainWindowOpensOnTheShippedDataWithAThumbnailPerTest()
         Dim thumbnails = ProgramDomain.Run(Function()
-                                               Using form As New MainForm(LoadShippedDataSet())
+                                               Using form As New MainForm(TestData.LoadShippedDataSet())
                                                    form.Show()
                                                    Dim list = form.Controls.Find("TestListFlowLayoutPanel", True).Single()
                                                    Return list.Controls.OfType(Of PreviewButton)().Where(Function(b) b.Image IsNot Nothing).Select(Function(b) b.Text).ToArray()
                                                End Using
                                            End Function)
 
-        Assert.Equal(LoadShippedDataSet().Test.OrderBy(Function(t) t.Number).Select(Function(t) t.Name), thumbnails)
+        Assert.Equal(TestData.LoadShippedDataSet().Test.OrderBy(Function(t) t.Number).Select(Function(t) t.Name), thumbnails)
     End Sub
 
     <Fact>
     Public Sub EarlierResultOpensInTheReportWithItsScoreAndPassMark()
         Dim report = ProgramDomain.Run(Function()
-                                           Dim ds = LoadShippedDataSet()
+                                           Dim ds = TestData.LoadShippedDataSet()
                                            ds.Merge(TestData.LoadDataSet().TestResult)
                                            Using form As New MainForm(ds)
                                                form.Show()
