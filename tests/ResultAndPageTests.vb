@@ -45,6 +45,26 @@ Public Class ResultAndPageTests
         Assert.Equal("new", File.ReadAllText(Path.Combine(second.FullName, "MosResult.dat")))
     End Sub
 
+    ''' <summary>
+    ''' Through the program's own handler of setting changes (see ProgramDomain), as the settings dialog sets it.
+    ''' </summary>
+    <Fact>
+    Public Sub ClearedResultFolderMovesTheSavedResultToTheDefaultFolder()
+        Dim results = ProgramDomain.Run(Function()
+                                            SettingUtility.Instance.ResultDatSavePath = NewTempDirectory().FullName
+                                            DataSetUtility.WriteResultData(TestData.LoadDataSet())
+                                            Dim old = FileUtility.GetResultDataFileInfo().FullName
+
+                                            SettingUtility.Instance.ResultDatSavePath = ""
+                                            Dim ds As New MosDataSet()
+                                            DataSetUtility.ReadResultData(ds)
+                                            Return {File.Exists(old).ToString(), (FileUtility.GetResultDataFileInfo().DirectoryName = FileUtility.DataPath.FullName).ToString(),
+                                                    ds.TestResult.FindById(1).Point.ToString()}
+                                        End Function)
+
+        Assert.Equal({"False", "True", "700"}, results)
+    End Sub
+
     <Fact>
     Public Sub ReportPageHoldsTheResultsTasksAndItsProjectsConfirmButton()
         Using result = DataSetUtility.NewTestResultDataSet(TestData.LoadDataSet(), 1)

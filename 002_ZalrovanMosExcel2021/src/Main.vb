@@ -96,9 +96,9 @@ Public Class Main
 
     Private Shared Sub SettingsChanged(key As String, value As String)
         ' This runs before the new value is stored, while My.Settings still holds the old path to
-        ' move from. A blank old path skips the move.
+        ' move from. A blank old path skips the move; a blank new path is the default folder, as SettingUtility reads it.
         If key.Equals("ResultDatSavePath") AndAlso Not String.IsNullOrWhiteSpace(My.Settings.ResultDatSavePath) Then
-            MoveResultData(New DirectoryInfo(My.Settings.ResultDatSavePath), New DirectoryInfo(value))
+            MoveResultData(New DirectoryInfo(My.Settings.ResultDatSavePath), If(String.IsNullOrWhiteSpace(value), FileUtility.DataPath, New DirectoryInfo(value)))
         End If
         My.Settings(key) = value
         My.Settings.Save()
