@@ -40,6 +40,27 @@ Public Class SpreadsheetGradingTests
         End Try
     End Function
 
+    ''' <summary>
+    ''' Grades task {test}-{project}-{task} of the shipped content, as the program does, on a copy of the
+    ''' workbook that the task is graded against in that mode, after change has altered the copy.
+    ''' </summary>
+    Friend Shared Function GradeChangedAnswer(test As Integer, project As Integer, taskNumber As Integer, mode As TestMode, change As Action(Of DocumentFormat.OpenXml.Packaging.SpreadsheetDocument)) As Boolean
+        Dim task = TestData.LoadShippedDataSet().Task.First(Function(t) t.Number = taskNumber AndAlso t.ProjectRow.Number = project AndAlso t.ProjectRow.TestRow.Number = test)
+        Dim answer = If(mode = TestMode.Practice, FileUtility.GetAnswerFileInfo(task), FileUtility.GetLastAnswerFileInfo(task))
+        Dim copy = answer.CopyTo(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx"))
+        Try
+            Using document = DocumentFormat.OpenXml.Packaging.SpreadsheetDocument.Open(copy.FullName, True)
+                change(document)
+            End Using
+            Dim name = String.Format("Zalrovan.Mos.Excel2021.Verifier{0}_{1}_{2}", test, project, taskNumber)
+            Using verifier = CType(GetType(Verifier1_1_1).Assembly.CreateInstance(name), AbstractVerifier)
+                Return verifier.isSuccess(task, copy, New List(Of FileInfo), mode)
+            End Using
+        Finally
+            copy.Delete()
+        End Try
+    End Function
+
     <Fact>
     Public Sub ReturnReasonsTextMustMatchTheAnswer()
         Dim fill = Function(text As String) Sub(s As IXLWorksheet) s.Range("A2:C9").Value = text
