@@ -15,6 +15,10 @@ Public Class SectionPanelTests
             Assert.Equal({1, 1}, bars.Select(Function(b) b.MaxValue))
             ' A full section fills the bar's whole width (404 in the designer); an unsolved one has none.
             Assert.Equal({404, 0}, bars.Select(Function(b) b.Controls.OfType(Of PointBar)().Single().Width))
+
+            ' Showing a result again replaces the bars.
+            panel.TestResultId = 1
+            Assert.Equal(2, panel.Controls.OfType(Of SectionBar)().Count())
         End Using
     End Sub
 

@@ -35,4 +35,16 @@ Public Class SettingsWorkerTests
         AutoSave.DeleteValue()
     End Sub
 
+    <Fact>
+    Public Sub RestoringABackupTakenWithoutTheKeyAndDeleteKeyRemoveTheKey()
+        Dim warnings = ExcelRegistry(Of Integer).VBAWarnings
+        warnings.SetValueToRegistry(1)
+        warnings.SetRegistoryInfo(New RegistoryInfo(Of Integer)(False, False, 0))
+        Assert.False(warnings.GetRegistoryInfo().HasKey)
+
+        warnings.SetValueToRegistry(1)
+        warnings.DeleteKey()
+        Assert.False(warnings.GetRegistoryInfo().HasKey)
+    End Sub
+
 End Class

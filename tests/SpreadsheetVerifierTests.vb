@@ -198,4 +198,15 @@ Public Class SpreadsheetVerifierTests
         Assert.False(IsSameBarChart(work.PlotArea.GetFirstChild(Of Cht.BarChart), chart("x", "bar").PlotArea.GetFirstChild(Of Cht.BarChart)))
     End Sub
 
+    <Fact>
+    Public Sub PointsAndSegmentsOnPolygonEdges()
+        Assert.True(IsPresenceOnLine(New Point(5, 0), New Point(0, 0), New Point(10, 0)))
+        Assert.True(IsPresenceOnLine(New Point(0, 5), New Point(0, 10), New Point(0, 0)))
+        Assert.True(IsPresenceOnLine(New Point(5, 5), New Point(0, 0), New Point(10, 10)))
+        Assert.False(IsPresenceOnLine(New Point(15, 15), New Point(10, 10), New Point(0, 0)))
+        ' A segment across the square from its left edge to its right edge lies inside it.
+        Dim square = New List(Of Point) From {New Point(0, 0), New Point(10, 0), New Point(10, 10), New Point(0, 10)}
+        Assert.True(IsIntersected(New Point(0, 5), New Point(10, 5), square))
+    End Sub
+
 End Class

@@ -64,20 +64,20 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub UpdateInformationFromTheServerKeepsOnlyVersionsNewerThanTheProgram()
+    Public Sub UpdateInformationFromTheServerKeepsOnlyVersionsNewerThanTheProgramAndNamesTheHighest()
         Dim current = ProgramDomain.Run(Function() FileUtility.GetCurrentVersion())
         Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()))
         File.WriteAllText(Path.Combine(folder.FullName, "update-info.xml"),
-                          "<MosDataSet xmlns=""http://tempuri.org/MosDataSet.xsd"">" & String.Concat({"0.0.0.1", current, "99.0.0.0"}.Select(Function(v) String.Format("<UpdateInfo><Version>{0}</Version><FileName>setup-{0}.zip</FileName></UpdateInfo>", v))) &
+                          "<MosDataSet xmlns=""http://tempuri.org/MosDataSet.xsd"">" & String.Concat({"0.0.0.1", current, "99.9.0.0", "99.10.0.0"}.Select(Function(v) String.Format("<UpdateInfo><Version>{0}</Version><FileName>setup-{0}.zip</FileName></UpdateInfo>", v))) &
                           "<LastUpdate><ProgramFile>2022-06-01T00:00:00</ProgramFile></LastUpdate></MosDataSet>")
 
         Using UpdateServer.Server.Serve(folder.FullName)
             Dim versions = ProgramDomain.Run(Function()
                                                  UpdateManager.Instance.ReloadUpdateInfoBySupportSite()
-                                                 Return UpdateManager.Instance.UpdateInfo.UpdateInfo.Select(Function(r) r.Version).ToArray()
+                                                 Return UpdateManager.Instance.UpdateInfo.UpdateInfo.Select(Function(r) r.Version).Concat({UpdateManager.Instance.LastUpdateVersion}).ToArray()
                                              End Function)
 
-            Assert.Equal({"99.0.0.0"}, versions)
+            Assert.Equal({"99.9.0.0", "99.10.0.0", "99.10.0.0"}, versions)
         End Using
     End Sub
 

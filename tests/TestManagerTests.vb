@@ -22,11 +22,15 @@ Public Class TestManagerTests
     ''' <summary>
     ''' Clicks a link of the command bar and gives answer to the message boxes that it shows.
     ''' </summary>
-    Private Shared Sub ClickLink(name As String, answer As DialogResult)
+    Private Shared Sub ClickLink(name As String, answer As DialogResult, Optional byClick As Boolean = False)
         Dim link = CType(Bar().Controls.Find(name, True).Single(), LinkLabel)
         _answer = answer
         AddHandler Application.Idle, AddressOf AnswerDialogs
         Try
+            If byClick Then
+                GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {EventArgs.Empty})
+                Return
+            End If
             GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
         Finally
             RemoveHandler Application.Idle, AddressOf AnswerDialogs
@@ -118,6 +122,28 @@ Public Class TestManagerTests
                                       End Function)
 
         Assert.Equal({True, True, True, True}, clock)
+    End Sub
+
+    <Fact>
+    Public Sub TheClockRunsOnAfterTheBarsLinksFindExcelBusy()
+        Dim clock = ProgramDomain.Run(Function()
+                                          TestManager.Instance.StartTest(New RealTestContent(TestData.LoadDataSet(), 1))
+                                          ' The stand-in is busy as Excel is while a cell is being edited.
+                                          Dim excel = Excel16Manager.Instance.Application
+                                          Dim ready = excel.GetType().GetField("_Ready", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                          ready.SetValue(excel, False)
+                                          Dim running As New List(Of Boolean)
+                                          For Each name In {"TileLinkLabel", "MinimizeLinkLabel", "AbortTestLinkLabel"}
+                                              Dim before = ClockAfter(0)
+                                              ClickLink(name, DialogResult.OK, name = "TileLinkLabel")
+                                              running.Add(ClockAfter(1.5) <> before)
+                                          Next
+                                          ready.SetValue(excel, True)
+                                          ClickLink("AbortTestLinkLabel", DialogResult.Yes)
+                                          Return running.ToArray()
+                                      End Function)
+
+        Assert.Equal({True, True, True}, clock)
     End Sub
 
 End Class

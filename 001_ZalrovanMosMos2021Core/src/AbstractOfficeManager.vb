@@ -156,8 +156,8 @@ Public MustInherit Class AbstractOfficeManager
         'Officeアプリケーションの起動時状態を記録
         Me.StartingStatus = NewCurrentStatus(False)
 
-        ' Defaults are always applied here, whatever the caller passes.
-        Dim status As AbstractStatus = NewDefaultStatus()
+        ' A status from an earlier session replaces the defaults, as in Open.
+        Dim status As AbstractStatus = If(lastStatus, NewDefaultStatus())
         SetStatus(status)
 
         LogUtility.WriteEntry(System.Reflection.MethodBase.GetCurrentMethod, "End", TraceEventType.Information)
@@ -361,7 +361,7 @@ Public MustInherit Class AbstractOfficeManager
             If childWindowProcessId = processId Then
                 Exit Do
             End If
-            currentChild = User32APIUtility.FindWindowEx(IntPtr.Zero, currentChild, className, String.Empty)
+            currentChild = User32APIUtility.FindWindowEx(IntPtr.Zero, currentChild, className, Nothing)
         Loop
         Return currentChild
 

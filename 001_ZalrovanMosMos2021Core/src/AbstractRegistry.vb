@@ -46,8 +46,9 @@ Public MustInherit Class AbstractRegistry(Of T)
 
     Public Sub SetRegistoryInfo(ByVal info As RegistoryInfo(Of T))
         If Not info.HasKey Then
-            Dim keyByRegistry = Registry.CurrentUser.GetValue(Me.Key)
+            Dim keyByRegistry = Registry.CurrentUser.OpenSubKey(Me.Key)
             If keyByRegistry IsNot Nothing Then
+                keyByRegistry.Close()
                 Registry.CurrentUser.DeleteSubKey(Me.Key)
                 Return
             End If
@@ -101,7 +102,7 @@ Public MustInherit Class AbstractRegistry(Of T)
     Public Sub SetValueToRegistry(ByVal value As T)
         Using dbNameKey As RegistryKey = Registry.CurrentUser.OpenSubKey(Me.Key, True)
             If dbNameKey Is Nothing Then
-                Registry.CurrentUser.CreateSubKey(Me.Key)
+                Registry.CurrentUser.CreateSubKey(Me.Key).Close()
                 Using saveDbNameKey As RegistryKey = Registry.CurrentUser.OpenSubKey(Me.Key, True)
                     saveDbNameKey.SetValue(Me.Name, value)
                 End Using
@@ -119,7 +120,7 @@ Public MustInherit Class AbstractRegistry(Of T)
             If dbNameKey Is Nothing Then
                 ' The subkey is created even when values is Nothing; deleteKey removes it
                 ' again below.
-                Registry.CurrentUser.CreateSubKey(subKey)
+                Registry.CurrentUser.CreateSubKey(subKey).Close()
                 If values Is Nothing Then
                     deleteKey = True
                 Else
@@ -165,6 +166,7 @@ Public MustInherit Class AbstractRegistry(Of T)
                 Return
             End If
         End Using
+        Registry.CurrentUser.DeleteSubKey(Me.Key)
     End Sub
 
     ''' <summary>

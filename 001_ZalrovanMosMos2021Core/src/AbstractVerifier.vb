@@ -570,11 +570,10 @@ Public MustInherit Class AbstractVerifier
 
                     If IsPresenceOnLine(secondWorkPoint, point2, point3) Then
 
-                        ' The value tested here is the difference start minus second, taken as a
-                        ' point, not a point taken from the segment.
+                        ' The midpoint of the segment is tested, since both of its ends lie on edges.
                         Dim targetPoint As Point = Nothing
-                        targetPoint.X = startWorkPoint.X - secondWorkPoint.X
-                        targetPoint.Y = startWorkPoint.Y - secondWorkPoint.Y
+                        targetPoint.X = (startWorkPoint.X + secondWorkPoint.X) \ 2
+                        targetPoint.Y = (startWorkPoint.Y + secondWorkPoint.Y) \ 2
                         If IsInsideGeometry(targetPoint, coordinateList) = False Then
                             Return False
                         End If
@@ -597,8 +596,8 @@ Public MustInherit Class AbstractVerifier
                     If IsPresenceOnLine(startWorkPoint, point2, point3) Then
 
                         Dim targetPoint As Point = Nothing
-                        targetPoint.X = startWorkPoint.X - secondWorkPoint.X
-                        targetPoint.Y = startWorkPoint.Y - secondWorkPoint.Y
+                        targetPoint.X = (startWorkPoint.X + secondWorkPoint.X) \ 2
+                        targetPoint.Y = (startWorkPoint.Y + secondWorkPoint.Y) \ 2
                         If IsInsideGeometry(targetPoint, coordinateList) = False Then
                             Return False
                         End If
@@ -617,9 +616,9 @@ Public MustInherit Class AbstractVerifier
     End Function
 
     Protected Function IsPresenceOnLine(targetPoint As Point, firstLinePoint As Point, secondLinePoint As Point) As Boolean
-        Dim rect As Rectangle = New Rectangle(firstLinePoint.X, firstLinePoint.Y, firstLinePoint.X - secondLinePoint.X, firstLinePoint.Y - secondLinePoint.Y)
+        Dim rect As Rectangle = Rectangle.FromLTRB(System.Math.Min(firstLinePoint.X, secondLinePoint.X), System.Math.Min(firstLinePoint.Y, secondLinePoint.Y), System.Math.Max(firstLinePoint.X, secondLinePoint.X) + 1, System.Math.Max(firstLinePoint.Y, secondLinePoint.Y) + 1)
         ' A zero cross product means the target is collinear with the two line points. The
-        ' rectangle test then bounds where it may lie.
+        ' rectangle test, ends included, then bounds where it may lie.
         If (firstLinePoint.X - secondLinePoint.X) * (targetPoint.Y - firstLinePoint.Y) + (firstLinePoint.Y - secondLinePoint.Y) * (firstLinePoint.X - targetPoint.X) = 0 AndAlso rect.Contains(targetPoint) Then
             Return True
         Else

@@ -194,6 +194,8 @@ Public MustInherit Class AbstractWordprocessingDocumentVerifier
             Else
                 Return False
             End If
+        ElseIf arg1 Is Nothing Then
+            Return False
         Else
             Dim top0 = arg0.Top.Value
             Dim top1 = arg1.Top.Value

@@ -155,9 +155,9 @@ Public Class CommandForm
         ' Handle must not be requested on a disposed form.
         If Me.IsDisposed Then Return
 
-        ' HWND_NOTOPMOST clears the TopMost set in the designer. NOACTIVATE leaves focus in the
+        ' HWND_TOPMOST keeps the TopMost set in the designer. NOACTIVATE leaves focus in the
         ' Office application, and NOMOVE and NOSIZE keep the bar where it is.
-        User32APIUtility.SetWindowPos(Me.Handle, User32APIUtility.HWND_NOTOPMOST, 0, 0, 0, 0,
+        User32APIUtility.SetWindowPos(Me.Handle, User32APIUtility.HWND_TOPMOST, 0, 0, 0, 0,
                                       User32APIUtility.SetWindowPosFlags.SHOWWINDOW Or
                                       User32APIUtility.SetWindowPosFlags.NOACTIVATE Or
                                       User32APIUtility.SetWindowPosFlags.NOMOVE Or
@@ -400,8 +400,8 @@ Public Class CommandForm
             ButtonsFlowLayoutPanel.Enabled = False
             TestManager.Instance.StopTimer()
 
-            ' Unlike the other commands, this path returns without restarting the timer.
             If Not TestManager.Instance.CheckOfficeApplicationDialog(False) Then
+                TestManager.Instance.StartTimer()
                 Return
             End If
 
@@ -468,6 +468,7 @@ Public Class CommandForm
     Private Sub TileLinkLabel_Click(sender As Object, e As EventArgs) Handles TileLinkLabel.Click
         TestManager.Instance.StopTimer()
         If Not TestManager.Instance.CheckOfficeApplicationDialog(False) Then
+            TestManager.Instance.StartTimer()
             Return
         End If
         ' Tiling always restores the bar from minimized. The icon is reset to match before the
@@ -482,6 +483,7 @@ Public Class CommandForm
     Private Sub MinimizeLinkLabel_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles MinimizeLinkLabel.LinkClicked
         TestManager.Instance.StopTimer()
         If Not TestManager.Instance.CheckOfficeApplicationDialog(False) Then
+            TestManager.Instance.StartTimer()
             Return
         End If
         ' While minimized, the icon shows Normalize so the next click restores the bar.

@@ -30,13 +30,14 @@ Public Class MovieUtility
 
         Dim psi As New ProcessStartInfo()
         psi.FileName = player.FullName
-        psi.Arguments = targetMovieFileInfo.FullName
+        psi.Arguments = ControlChars.Quote & targetMovieFileInfo.FullName & ControlChars.Quote
 
         ' WaitForExit below blocks the calling thread until the player closes.
-        Dim p As Process = Process.Start(psi)
+        Using p As Process = Process.Start(psi)
 
-        ' 終了を待つ
-        p.WaitForExit()
+            ' 終了を待つ
+            p.WaitForExit()
+        End Using
 
     End Sub
 

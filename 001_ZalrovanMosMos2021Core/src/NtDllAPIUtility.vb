@@ -31,7 +31,7 @@ Public Class NtDllAPIUtility
     ''' <summary>
     ''' RtlGetVersion メソッドで利用する RTL_OSVERSIONINFOEXW クラス
     ''' </summary>
-    <StructLayout(LayoutKind.Sequential)>
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Unicode)>
     Public Class RTL_OSVERSIONINFOEXW
         ''' <summary>
         ''' Field order and types mirror the native structure. Reordering them changes both the

@@ -12,6 +12,7 @@ Public Class OsVersionChecker
     Private Shared Function RtlGetVersion(ByRef versionInfo As OSVERSIONINFOEX) As Integer
     End Function
     
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Unicode)>
     Private Structure OSVERSIONINFOEX
         Public dwOSVersionInfoSize As UInteger
         Public dwMajorVersion As UInteger

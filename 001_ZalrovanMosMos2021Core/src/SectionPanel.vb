@@ -99,6 +99,8 @@ Public Class SectionPanel
     ''' </summary>
     ''' <param name="source"></param>
     Private Sub SetupSectionBars(source As MosDataSet)
+        ' The bars of an earlier result are disposed, which also removes them from Controls.
+        If _bars IsNot Nothing Then _bars.Values.ToList().ForEach(Sub(oldBar) oldBar.Dispose())
         If source Is Nothing Then Return
         If TestResult Is Nothing Then Return
 

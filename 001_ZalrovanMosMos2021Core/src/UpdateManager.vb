@@ -74,8 +74,8 @@ Public Class UpdateManager
                ' Starting empty lets any qualifying row replace it. The result is the highest
                ' version at or above the current one, or empty when none qualifies.
                Dim maxVersion = String.Empty
-               For Each row In From r In UpdateInfo.UpdateInfo Where currentVersion.Replace(".", "") <= r.Version.Replace(".", "")
-                   If maxVersion.Replace(".", "") < row.Version.Replace(".", "") Then
+               For Each row In From r In UpdateInfo.UpdateInfo Where New Version(currentVersion) <= New Version(r.Version)
+                   If maxVersion = String.Empty OrElse New Version(maxVersion) < New Version(row.Version) Then
                        maxVersion = row.Version
                    End If
                Next
@@ -97,7 +97,7 @@ Public Class UpdateManager
                If LastUpdateData Is Nothing Then
                    ' The resource date must be written as yyyy/MM/dd. The output uses the current
                    ' culture's short date.
-                   Return Date.ParseExact(AssemblyUtility.GetResourceText(ResourceNames.FirstReleaseDate), "yyyy/MM/dd", Nothing).ToString("d")
+                   Return Date.ParseExact(AssemblyUtility.GetResourceText(ResourceNames.FirstReleaseDate), "yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture).ToString("d")
                Else
                    Return LastUpdateData.ProgramFile.ToString("d")
                End If
@@ -187,7 +187,7 @@ Public Class UpdateManager
                ' Rows are collected first so the table is not changed while the query enumerates
                ' it. Only strictly newer versions remain.
                Dim list = New List(Of MosDataSet.UpdateInfoRow)
-               For Each row In From r In tmp.UpdateInfo Where r.Version.Replace(".", "") <= currentVersion.Replace(".", "")
+               For Each row In From r In tmp.UpdateInfo Where New Version(r.Version) <= New Version(currentVersion)
                    list.Add(row)
                Next
                For Each row In list
