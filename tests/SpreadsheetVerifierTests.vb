@@ -1,6 +1,7 @@
 Imports System.IO
 Imports ClosedXML.Excel
 Imports Cht = DocumentFormat.OpenXml.Drawing.Charts
+Imports Drw = DocumentFormat.OpenXml.Drawing
 
 ''' <summary>
 ''' The spreadsheet comparison helpers, by family, on two small workbooks (work and answer) that each
@@ -78,6 +79,19 @@ Public Class SpreadsheetVerifierTests
         Assert.True(IsSameCellStyleFull(WorkDocument.GetCellStyle(0, 1, 3), AnswerDocument.GetCellStyle(0, 1, 3)))
         Assert.True(IsSameColumnWidth(0, 0, 5, 0.25))
         Assert.False(IsSameColumnWidth(0, 0, 5, 0.1))
+    End Sub
+
+    <Fact>
+    Public Sub ColorsAndRanges()
+        Dim red = Function(portion As Integer) New Drw.Accent1Color(New Drw.RgbColorModelPercentage() With {.RedPortion = portion, .GreenPortion = 0, .BluePortion = 0})
+        Assert.False(IsSameVal_Color2Type(red(100000), red(0)))
+        Assert.True(IsSameVal_Color2Type(red(100000), red(100000)))
+        ' AbstractSpreadsheetVerifier shadows the range overloads, so the UInteger one is reached by reflection.
+        Dim withinTwo = Function(work As UInteger, answer As UInteger) CBool(GetType(AbstractVerifier).GetMethods(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+            Single(Function(m) m.Name = "IsSameVal_OpenXmlSimpleType" AndAlso m.GetParameters()(2).ParameterType Is GetType(UInteger)).
+            MakeGenericMethod(GetType(DocumentFormat.OpenXml.UInt32Value)).Invoke(Me, {New DocumentFormat.OpenXml.UInt32Value(work), New DocumentFormat.OpenXml.UInt32Value(answer), 2UI}))
+        Assert.True(withinTwo(1UI, 0UI))
+        Assert.False(withinTwo(3UI, 0UI))
     End Sub
 
     <Fact>

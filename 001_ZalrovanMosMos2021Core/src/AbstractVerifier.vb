@@ -197,12 +197,18 @@ Public MustInherit Class AbstractVerifier
                 Next
                 _workSubOfficeDocuments.Clear()
             End If
+            If _workOfficeDocument IsNot Nothing Then
+                _workOfficeDocument.Dispose()
+            End If
 
             If _answerDocument IsNot Nothing Then
                 _answerDocument.Dispose()
             End If
             If _answerDocumentForPractice IsNot Nothing Then
                 _answerDocumentForPractice.Dispose()
+            End If
+            If _answerOfficeDocument IsNot Nothing Then
+                _answerOfficeDocument.Dispose()
             End If
         End Try
     End Function
@@ -374,11 +380,9 @@ Public MustInherit Class AbstractVerifier
         ElseIf arg0 Is Nothing OrElse arg1 Is Nothing Then
             Return False
 
-        ElseIf arg0.RgbColorModelHex Is Nothing AndAlso arg1.RgbColorModelHex Is Nothing Then
-            Return True
-        ElseIf arg0.RgbColorModelHex Is Nothing OrElse arg1.RgbColorModelHex Is Nothing Then
+        ElseIf arg0.RgbColorModelHex Is Nothing Xor arg1.RgbColorModelHex Is Nothing Then
             Return False
-        ElseIf IsSameVal_OpenXmlSimpleType(Of HexBinaryValue)(arg0.RgbColorModelHex.Val, arg1.RgbColorModelHex.Val) = False Then
+        ElseIf arg0.RgbColorModelHex IsNot Nothing AndAlso IsSameVal_OpenXmlSimpleType(Of HexBinaryValue)(arg0.RgbColorModelHex.Val, arg1.RgbColorModelHex.Val) = False Then
             Return False
 
         ElseIf arg0.RgbColorModelPercentage Is Nothing AndAlso arg1.RgbColorModelPercentage Is Nothing Then
@@ -437,7 +441,7 @@ Public MustInherit Class AbstractVerifier
             If UInt32.TryParse(arg1.InnerText, val1) = False Then
                 Return result
             End If
-            Return (val1 - permissibleRange) <= val0 AndAlso val0 <= (val1 + permissibleRange)
+            Return (CLng(val1) - permissibleRange) <= val0 AndAlso val0 <= (CLng(val1) + permissibleRange)
         End If
     End Function
 

@@ -36,6 +36,7 @@ Public Class OfficeInstallTypeChecker
         Dim p = Process.Start(psi)
         ' Blocks until PowerShell closes its output. Only standard output is read.
         Dim result = p.StandardOutput.ReadToEndAsync.Result
+        p.Dispose()
         ' Any non-empty output means the store package exists. Empty output falls through to
         ' Desktop.
         If Not String.IsNullOrEmpty(result) Then

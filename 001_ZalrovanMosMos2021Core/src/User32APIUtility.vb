@@ -177,6 +177,10 @@ Public Class User32APIUtility
     Private Shared Function SHGetStockIconInfo(ByVal siid As UInteger, ByVal uFlags As UInteger, ByRef sii As SHSTOCKICONINFO) As Integer
     End Function
 
+    <DllImport("user32.dll", EntryPoint:="DestroyIcon")>
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
     ''' <summary>
     ''' SendMessage waits until the target window handles the message, so a hung target blocks
     ''' the caller.
@@ -287,8 +291,11 @@ Public Class User32APIUtility
             Marshal.ThrowExceptionForHR(hr)
         End If
 
-        ' The returned Icon does not own hIcon, so disposing it does not free the native icon.
-        Return Icon.FromHandle(sii.hIcon)
+        ' FromHandle does not take ownership, so the Icon returned is an owned copy and the
+        ' native handle is destroyed here.
+        Dim shieldIcon = CType(Icon.FromHandle(sii.hIcon).Clone(), Icon)
+        DestroyIcon(sii.hIcon)
+        Return shieldIcon
     End Function
 
     ' Kill the ControlBox (the little x in the corner) and all associated menu items.

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Creates verifiers by class name and caches one per task row for the life of the process.
+''' Creates verifiers by class name and caches one per task row until a factory is disposed.
 ''' </summary>
 Public Class VerifierFactory
     Implements IDisposable
@@ -55,8 +55,8 @@ Public Class VerifierFactory
     End Function
 
     ''' <summary>
-    ''' Creates every verifier for the test in project and task order. The key for the test is
-    ''' only added once at least one task row exists, which the final lookup needs.
+    ''' Creates every verifier for the test in project and task order. A test without task rows
+    ''' gets an empty result.
     ''' </summary>
     Public Shared Function GetVerifiers(ByVal testRow As MosDataSet.TestRow) As Dictionary(Of Integer, Dictionary(Of MosDataSet.TaskRow, AbstractVerifier))
         'テストをロードした直後に使われることを想定し、すべてのVerifierをインスタンス化する
@@ -65,6 +65,9 @@ Public Class VerifierFactory
                 GetVerifier(taskRow)
             Next
         Next
+        If Not _verifiers.ContainsKey(testRow.Number) Then
+            _verifiers.Add(testRow.Number, New Dictionary(Of Integer, Dictionary(Of MosDataSet.TaskRow, AbstractVerifier)))
+        End If
         Return _verifiers(testRow.Number)
     End Function
 
@@ -74,7 +77,7 @@ Public Class VerifierFactory
     ' IDisposable
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         ' The cache is Shared, so this disposes the cached verifiers of every test, not only
-        ' those reached through this instance. The cache itself is not emptied.
+        ' those reached through this instance, and empties the cache.
         If Not Me.disposedValue Then
             If disposing Then
                 For Each projectNumbers In _verifiers.Values
@@ -84,6 +87,7 @@ Public Class VerifierFactory
                         Next
                     Next
                 Next
+                _verifiers.Clear()
             End If
 
         End If
