@@ -1,6 +1,7 @@
 Imports System.IO
 Imports ClosedXML.Excel
 Imports Zalrovan.Mos.Excel2021
+Imports Xl = DocumentFormat.OpenXml.Spreadsheet
 
 ''' <summary>
 ''' Grades Verifier classes end to end through isSuccess, as the program does, with a work workbook
@@ -74,6 +75,21 @@ Public Class SpreadsheetGradingTests
                                                         s.Range("A1:A2").CreateTable().Theme = theme
                                                     End Sub
         Assert.Equal({True, False}, Grade(Function() New Verifier1_1_1(), "顧客リスト", table(XLTableTheme.TableStyleMedium9), table(XLTableTheme.TableStyleLight1)))
+    End Sub
+
+    Private Shared Function SheetPart(document As DocumentFormat.OpenXml.Packaging.SpreadsheetDocument, name As String) As DocumentFormat.OpenXml.Packaging.WorksheetPart
+        Dim sheet = document.WorkbookPart.Workbook.Descendants(Of Xl.Sheet)().First(Function(s) s.Name.Value = name)
+        Return CType(document.WorkbookPart.GetPartById(sheet.Id.Value), DocumentFormat.OpenXml.Packaging.WorksheetPart)
+    End Function
+
+    <Fact>
+    Public Sub TrainingTotalsMustBeTwoDecimalsInBothTrainingColumns()
+        ' 基礎研修's average (F24) left in the general format fails.
+        Assert.False(GradeChangedAnswer(4, 1, 3, TestMode.Practice, Sub(d) SheetPart(d, "研修受講者").Worksheet.Descendants(Of Xl.Cell)().First(Function(c) c.CellReference.Value = "F24").StyleIndex = 1UI))
+        ' The built-in number format with a red minus sign passes.
+        Assert.True(GradeChangedAnswer(4, 1, 3, TestMode.Practice, Sub(d) d.WorkbookPart.WorkbookStylesPart.Stylesheet.NumberingFormats.Elements(Of Xl.NumberingFormat)().First(Function(f) f.NumberFormatId.Value = 166UI).FormatCode = "0.00_ ;[Red]\-0.00\ "))
+        ' A renamed column that has no totals passes.
+        Assert.True(GradeChangedAnswer(4, 1, 3, TestMode.Practice, Sub(d) SheetPart(d, "研修受講者").TableDefinitionParts.First().Table.TableColumns.Elements(Of Xl.TableColumn)().First(Function(c) c.Name.Value = "氏名").Name = "名前"))
     End Sub
 
 End Class

@@ -86,10 +86,10 @@ Public Class Verifier2_4_4
 
                 ' The marker symbol is checked only when the answer series defines a marker.
                 If answerMarker IsNot Nothing Then
-                    If Not IsSameVal_OpenXmlLeafElement(workMarker.Symbol, answerMarker.Symbol) Then
+                    If Not IsSameVal_OpenXmlLeafElement(workMarker?.Symbol, answerMarker.Symbol) Then
                         ' A hidden marker is accepted in place of the answer's symbol. Any
                         ' other mismatch fails.
-                        If RealModeSymbolVal.Equals(CStr(workMarker.Symbol.Val)) Then
+                        If workMarker?.Symbol IsNot Nothing AndAlso RealModeSymbolVal.Equals(CStr(workMarker.Symbol.Val)) Then
 
                         Else
                             Return False
@@ -99,7 +99,7 @@ Public Class Verifier2_4_4
 
                 ' Each series is checked on its title, its category labels and its values,
                 ' each by formula and cached points.
-                If Not IsSameStringReference(workSeries.SeriesText.StringReference, answerSeries.SeriesText.StringReference) Then                '凡例の項目名
+                If Not IsSameStringReference(workSeries.SeriesText?.StringReference, answerSeries.SeriesText.StringReference) Then                '凡例の項目名
                     Return False
                 End If
 
@@ -122,7 +122,7 @@ Public Class Verifier2_4_4
         If work Is Nothing AndAlso answer Is Nothing Then
             Return True
         Else
-            Return work.InnerXml.Equals(answer.InnerXml)
+            Return work IsNot Nothing AndAlso answer IsNot Nothing AndAlso work.InnerXml.Equals(answer.InnerXml)
         End If
     End Function
 
@@ -134,7 +134,7 @@ Public Class Verifier2_4_4
         If work Is Nothing AndAlso answer Is Nothing Then
             Return True
         End If
-        If Not work.Formula.Text.Equals(answer.Formula.Text) Then
+        If IsExistEither(work, answer) OrElse Not work.Formula.Text.Equals(answer.Formula.Text) Then
             Return False
         End If
         ' The point counts must match before the cached points are compared one by one.
@@ -162,7 +162,7 @@ Public Class Verifier2_4_4
         If work Is Nothing AndAlso answer Is Nothing Then
             Return True
         End If
-        If Not work.Formula.Text.Equals(answer.Formula.Text) Then
+        If IsExistEither(work, answer) OrElse Not work.Formula.Text.Equals(answer.Formula.Text) Then
             Return False
         End If
         If Not IsSameVal_OpenXmlLeafElement(work.NumberingCache.PointCount, answer.NumberingCache.PointCount) Then
@@ -262,8 +262,8 @@ Public Class Verifier2_4_5
             Dim answerSeriesList = answer.Elements(Of DocumentFormat.OpenXml.Drawing.Charts.LineChartSeries)
 
             ' In standard mode the series count need not equal the answer's. Only a chart with
-            ' no series fails.
-            If workSeriesList.Count < 1 Then
+            ' no series, or with more series than the answer, fails.
+            If workSeriesList.Count < 1 OrElse workSeriesList.Count > answerSeriesList.Count Then
                 Return False
             End If
 
@@ -278,12 +278,12 @@ Public Class Verifier2_4_5
                 ' Unlike the other checker, there is no "none" exemption here. Any symbol
                 ' difference fails.
                 If answerMarker IsNot Nothing Then
-                    If Not IsSameVal_OpenXmlLeafElement(workMarker.Symbol, answerMarker.Symbol) Then
+                    If Not IsSameVal_OpenXmlLeafElement(workMarker?.Symbol, answerMarker.Symbol) Then
                         Return False
                     End If
                 End If
 
-                If Not IsSameStringReference(workSeries.SeriesText.StringReference, answerSeries.SeriesText.StringReference) Then                '凡例の項目名
+                If Not IsSameStringReference(workSeries.SeriesText?.StringReference, answerSeries.SeriesText.StringReference) Then                '凡例の項目名
                     Return False
                 End If
                 If Not IsSameStringReference(workSeries.GetFirstChild(Of DocumentFormat.OpenXml.Drawing.Charts.CategoryAxisData)().StringReference, answerSeries.GetFirstChild(Of DocumentFormat.OpenXml.Drawing.Charts.CategoryAxisData)().StringReference) Then               '項目軸ラベル
@@ -305,7 +305,7 @@ Public Class Verifier2_4_5
         If work Is Nothing AndAlso answer Is Nothing Then
             Return True
         Else
-            Return work.InnerXml.Equals(answer.InnerXml)
+            Return work IsNot Nothing AndAlso answer IsNot Nothing AndAlso work.InnerXml.Equals(answer.InnerXml)
         End If
     End Function
 
@@ -316,7 +316,7 @@ Public Class Verifier2_4_5
         If work Is Nothing AndAlso answer Is Nothing Then
             Return True
         End If
-        If Not work.Formula.Text.Equals(answer.Formula.Text) Then
+        If IsExistEither(work, answer) OrElse Not work.Formula.Text.Equals(answer.Formula.Text) Then
             Return False
         End If
         If Not IsSameVal_OpenXmlLeafElement(work.StringCache.PointCount, answer.StringCache.PointCount) Then
@@ -340,7 +340,7 @@ Public Class Verifier2_4_5
         If work Is Nothing AndAlso answer Is Nothing Then
             Return True
         End If
-        If Not work.Formula.Text.Equals(answer.Formula.Text) Then
+        If IsExistEither(work, answer) OrElse Not work.Formula.Text.Equals(answer.Formula.Text) Then
             Return False
         End If
         If Not IsSameVal_OpenXmlLeafElement(work.NumberingCache.PointCount, answer.NumberingCache.PointCount) Then

@@ -73,6 +73,7 @@ Public Class Verifier1_2_5
     Private Function IsSameGraphFormula(ByVal workChart As Chart, ByVal answerChart As Chart) As Boolean
         Dim workCategoryAxisData As CategoryAxisData = workChart.Descendants(Of CategoryAxisData).FirstOrDefault
         Dim answerValueAxisData As CategoryAxisData = answerChart.Descendants(Of CategoryAxisData).FirstOrDefault
+        If workCategoryAxisData?.StringReference Is Nothing Then Return False
         Dim workCategoryAxisDataFormulaText As String = workCategoryAxisData.StringReference.Formula.Text
         Dim answerCategoryAxisDataFormulaText As String = answerValueAxisData.StringReference.Formula.Text
 

@@ -18,18 +18,18 @@ Public Class Verifier1_4_4
 
 
       If workSheetProperties Is Nothing Then Return False
-      ' The fit-to-page flag must match the answer's. PageSetupProperties is read on both sheets
+      ' The fit-to-page flag must match the answer's. The answer's PageSetupProperties is read
       ' without a null check.
-      If Me.IsSameVal_OpenXmlSimpleType(workSheetProperties.PageSetupProperties.FitToPage, answerSheetProperties.PageSetupProperties.FitToPage, Nothing) = False Then Return False
+      If Me.IsSameVal_OpenXmlSimpleType(workSheetProperties.PageSetupProperties?.FitToPage, answerSheetProperties.PageSetupProperties.FitToPage, Nothing) = False Then Return False
 
       Dim workPageSetup As DocumentFormat.OpenXml.Spreadsheet.PageSetup = Me.WorkDocument.GetPageSetup(newSheetIndex)
       Dim answerPageSetup As DocumentFormat.OpenXml.Spreadsheet.PageSetup = Me.AnswerDocument.GetPageSetup(answerSheetIndex)
 
       If workPageSetup Is Nothing Then Return False
 
-      ' An explicit portrait orientation fails the task. If the orientation attribute is absent,
-      ' this line passes, and the answer's orientation is never read.
-      If workPageSetup.Orientation IsNot Nothing AndAlso workPageSetup.Orientation.Value.Equals(DocumentFormat.OpenXml.Spreadsheet.OrientationValues.Portrait) Then Return False
+      ' Any orientation other than an explicit landscape fails the task. The answer's orientation
+      ' is never read.
+      If workPageSetup.Orientation Is Nothing OrElse Not workPageSetup.Orientation.Value.Equals(DocumentFormat.OpenXml.Spreadsheet.OrientationValues.Landscape) Then Return False
       ' Paper size and fit-to-width must equal the answer's. Fit-to-height is not compared.
       If Me.IsSameVal_OpenXmlSimpleType(workPageSetup.PaperSize, answerPageSetup.PaperSize, Nothing) = False Then Return False
       If Me.IsSameVal_OpenXmlSimpleType(workPageSetup.FitToWidth, answerPageSetup.FitToWidth, Nothing) = False Then Return False

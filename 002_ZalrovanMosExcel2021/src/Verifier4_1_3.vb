@@ -29,7 +29,7 @@ Public Class Verifier4_1_3
                 _expectedNumberFormats.Add("0.00_ );[Red]\(0.00\)")
                 _expectedNumberFormats.Add("0.00_);\(0.00\)")
                 _expectedNumberFormats.Add("0.00;[Red]0.00") '' 数字を赤にしてマイナス表示しない。
-                _expectedNumberFormats.Add("0.00_ ;[Red]\-0.00\") '' 数字を赤にしてマイナス表示する。
+                _expectedNumberFormats.Add("0.00_ ;[Red]\-0.00\ ") '' 数字を赤にしてマイナス表示する。
                 _expectedNumberFormats.Add("0.00;""△ ""0.00") '' 先行する符号で「△」と入力。
                 _expectedNumberFormats.Add("0.00;""▲ ""0.00") '' 先行する符号で「▲」と入力。
             End If
@@ -51,9 +51,9 @@ Public Class Verifier4_1_3
         If Not IsSameTableTotalRow(workTable, answerTable) Then Return False
 
         ' Row 24 is the last row of the A3:G24 table, where the totals row sits.
-        If Not IsSameCellStyle(workSheetIndex, 24, SpreadsheetDocument.GetColumnNumberFromLetter("G"), answerSheetIndex, ExpectedNumberFormats, False) Then Return False
+        If Not IsSameCellStyle(workSheetIndex, 24, SpreadsheetDocument.GetColumnNumberFromLetter("F"), answerSheetIndex, ExpectedNumberFormats, False) Then Return False
 
-        If Not IsSameCellStyle(workSheetIndex, 24, SpreadsheetDocument.GetColumnNumberFromLetter("H"), answerSheetIndex, ExpectedNumberFormats, False) Then Return False
+        If Not IsSameCellStyle(workSheetIndex, 24, SpreadsheetDocument.GetColumnNumberFromLetter("G"), answerSheetIndex, ExpectedNumberFormats, False) Then Return False
 
         Return True
     End Function
@@ -77,10 +77,11 @@ Public Class Verifier4_1_3
             Dim wColumn = workTable.TableColumns.Elements(Of TableColumn).FirstOrDefault(Function(c) c.Name.Value.Equals(CStr(aColumn.Name)))
 
             ' A column missing from the work table fails when the answer gives it a totals
-            ' label or function.
+            ' label or function, and is skipped otherwise.
             If wColumn Is Nothing Then
                 If aColumn.TotalsRowLabel IsNot Nothing Then Return False
                 If aColumn.TotalsRowFunction IsNot Nothing Then Return False
+                Continue For
             End If
 
             If Not IsSameVal_OpenXmlSimpleType(aColumn.TotalsRowLabel, wColumn.TotalsRowLabel, Nothing) Then Return False
@@ -91,7 +92,7 @@ Public Class Verifier4_1_3
                 ' For these two columns, a differing function is accepted only if the work
                 ' uses CountNumbers. Every other column must match exactly.
                 If wColumn.Name.Value.Equals(BasicTraining) OrElse wColumn.Name.Value.Equals(AppliedTraining) Then
-                    If wColumn.TotalsRowFunction.Value <> TotalsRowFunctionValues.CountNumbers Then Return False
+                    If wColumn.TotalsRowFunction Is Nothing OrElse wColumn.TotalsRowFunction.Value <> TotalsRowFunctionValues.CountNumbers Then Return False
 
                 Else
 

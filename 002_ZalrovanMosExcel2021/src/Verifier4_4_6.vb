@@ -34,9 +34,10 @@ Public Class Verifier4_4_6
         ' データラベルの検証
         Dim workBarChart = Me.WorkDocument.GetBarCharts(targetSheetIndex).FirstOrDefault()
         Dim answerBarChart = Me.AnswerDocument.GetBarCharts(AnswerSheetIndex).FirstOrDefault()
+        If workBarChart Is Nothing Then Return False
         ' Only the first series of the first bar chart is checked; labels on other series are
         ' ignored.
-        Dim workDataSeriesDataLables As DataLabels = workBarChart.Elements(Of BarChartSeries).FirstOrDefault().Elements(Of DataLabels).FirstOrDefault()
+        Dim workDataSeriesDataLables As DataLabels = workBarChart.Elements(Of BarChartSeries).FirstOrDefault()?.Elements(Of DataLabels).FirstOrDefault()
         Dim answerDataSeriesDataLables As DataLabels = answerBarChart.Elements(Of BarChartSeries).FirstOrDefault().Elements(Of DataLabels).FirstOrDefault()
         If Not IsSameDataLables(workDataSeriesDataLables, answerDataSeriesDataLables) Then
             Return False
@@ -69,7 +70,7 @@ Public Class Verifier4_4_6
         Dim workChartSpace As Chart = workChartPart.RootElement.Descendants(Of Chart).FirstOrDefault
 
         ' 1. グラフタイトル
-        Dim workChartTitle As Title = workChartSpace.Descendants(Of Title).FirstOrDefault()
+        Dim workChartTitle As Title = workChartSpace.Title
         If workChartTitle Is Nothing Then
             Return False
         End If
@@ -105,14 +106,13 @@ Public Class Verifier4_4_6
     End Function
 
     ''' <summary>
-    ''' Compares label position and six show flags. The learner's labels must have a position
-    ''' element. The answer's position is read without a null check, so the answer must carry
-    ''' one.
+    ''' Compares label position and six show flags. Labels or a position absent on both sides
+    ''' count as the same; absent on one side only, as different.
     ''' </summary>
     Private Function IsSameDataLables(workDataLables As DataLabels, answerDataLables As DataLabels) As Boolean
+        If workDataLables Is Nothing OrElse answerDataLables Is Nothing Then Return workDataLables Is Nothing AndAlso answerDataLables Is Nothing
         ' ラベル位置
-        If (workDataLables.GetFirstChild(Of DataLabelPosition)() Is Nothing) Then Return False
-        If Not workDataLables.GetFirstChild(Of DataLabelPosition)().Val.Value.Equals(answerDataLables.GetFirstChild(Of DataLabelPosition)().Val.Value) Then
+        If Not IsSameVal_OpenXmlLeafElement(workDataLables.GetFirstChild(Of DataLabelPosition)(), answerDataLables.GetFirstChild(Of DataLabelPosition)()) Then
             Return False
         End If
         ' 凡例マーカーを表示

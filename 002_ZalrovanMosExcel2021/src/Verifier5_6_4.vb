@@ -47,7 +47,7 @@ Public Class Verifier5_6_4
         End If
         Dim answerChart = AnswerDocument.GetCharts(answerSheetIndex).FirstOrDefault()
 
-        If Not workChart.Title.InnerText.Equals(answerChart.Title.InnerText) Then
+        If workChart.Title Is Nothing OrElse Not workChart.Title.InnerText.Equals(answerChart.Title.InnerText) Then
             Return False
         End If
 
@@ -181,6 +181,7 @@ Public Class Verifier5_6_4
         If workStringReference Is Nothing AndAlso answerStringReference Is Nothing Then
             Return True
         End If
+        If IsExistEither(workStringReference, answerStringReference) Then Return False
 
         Dim workStrRefExtInner = workStringReference.StrRefExtensionList.InnerText
         Dim answerStrRefExtInner = answerStringReference.StrRefExtensionList.InnerText
