@@ -1,6 +1,8 @@
 Imports System.IO
 Imports ClosedXML.Excel
 Imports Zalrovan.Mos.Excel2021
+Imports P = DocumentFormat.OpenXml.Packaging
+Imports S = DocumentFormat.OpenXml.Spreadsheet
 
 ''' <summary>
 ''' Grades Verifier classes end to end through isSuccess, as the program does, with a work workbook
@@ -61,6 +63,19 @@ Public Class SpreadsheetGradingTests
         End Try
     End Function
 
+    Private Shared Function SheetOf(document As P.SpreadsheetDocument, name As String) As S.Worksheet
+        Dim sheet = document.WorkbookPart.Workbook.Descendants(Of S.Sheet)().First(Function(s) s.Name.Value = name)
+        Return CType(document.WorkbookPart.GetPartById(sheet.Id.Value), P.WorksheetPart).Worksheet
+    End Function
+
+    Private Shared Function CellOf(document As P.SpreadsheetDocument, sheetName As String, reference As String) As S.Cell
+        Return SheetOf(document, sheetName).Descendants(Of S.Cell)().First(Function(c) c.CellReference.Value = reference)
+    End Function
+
+    Private Shared Function TableOf(document As P.SpreadsheetDocument, name As String) As S.Table
+        Return document.WorkbookPart.WorksheetParts.SelectMany(Function(w) w.TableDefinitionParts).First(Function(t) t.Table.Name.Value = name).Table
+    End Function
+
     <Fact>
     Public Sub ReturnReasonsTextMustMatchTheAnswer()
         Dim fill = Function(text As String) Sub(s As IXLWorksheet) s.Range("A2:C9").Value = text
@@ -74,6 +89,60 @@ Public Class SpreadsheetGradingTests
                                                         s.Range("A1:A2").CreateTable().Theme = theme
                                                     End Sub
         Assert.Equal({True, False}, Grade(Function() New Verifier1_1_1(), "顧客リスト", table(XLTableTheme.TableStyleMedium9), table(XLTableTheme.TableStyleLight1)))
+    End Sub
+
+    <Fact>
+    Public Sub SplitTextCellsMustHaveTheAnswersCellStyle()
+        Assert.False(GradeChangedAnswer(1, 3, 1, TestMode.Practice, Sub(d)
+                                                                        Dim styles = d.WorkbookPart.WorkbookStylesPart.Stylesheet
+                                                                        styles.CellStyles.Append(New S.CellStyle() With {.Name = "良い", .FormatId = 1UI, .BuiltinId = 26UI})
+                                                                        styles.CellFormats.Elements(Of S.CellFormat)().ElementAt(1).FormatId = 1UI
+                                                                    End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub TotalRowsPassWithARenamedColumnThatHasNoTotal()
+        Assert.True(GradeChangedAnswer(1, 7, 1, TestMode.Practice, Sub(d) TableOf(d, "営業記録7月").Descendants(Of S.TableColumn)().ElementAt(1).Name = "氏名"))
+        Assert.True(GradeChangedAnswer(3, 4, 3, TestMode.Practice, Sub(d) TableOf(d, "テーブル1").Descendants(Of S.TableColumn)().ElementAt(1).Name = "番号"))
+    End Sub
+
+    <Fact>
+    Public Sub EquivalentFormulasOfTheTraineeSheetPass()
+        Assert.True(GradeChangedAnswer(2, 7, 1, TestMode.Practice, Sub(d)
+                                                                       For row = 4 To 23
+                                                                           CellOf(d, "研修受講者", "G" & row).CellFormula.Text = String.Format("_xlfn.TEXTJOIN("""",TRUE,C{0},E{0},""@bp**.co.jp"")", row)
+                                                                       Next
+                                                                   End Sub))
+        Assert.True(GradeChangedAnswer(2, 7, 2, TestMode.Practice, Sub(d) CellOf(d, "研修受講者", "J1").CellFormula.Text = "1+INT(RAND()*20)"))
+    End Sub
+
+    <Fact>
+    Public Sub TitleRowPassesWithAPlainlyFormattedCellBelow()
+        Assert.True(GradeChangedAnswer(3, 4, 1, TestMode.Practice, Sub(d)
+                                                                       Dim row = New S.Row() With {.RowIndex = 2UI}
+                                                                       row.Append(New S.Cell() With {.CellReference = "A2", .StyleIndex = 0UI})
+                                                                       SheetOf(d, "2月売上記録").Descendants(Of S.Row)().First().InsertAfterSelf(row)
+                                                                   End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub ChangedBorderStyleInColumnCFails()
+        Assert.False(GradeChangedAnswer(4, 4, 5, TestMode.Practice, Sub(d)
+                                                                        Dim styles = d.WorkbookPart.WorkbookStylesPart.Stylesheet
+                                                                        Dim cell = CellOf(d, "登録者数推移", "C3")
+                                                                        Dim format = CType(styles.CellFormats.Elements(Of S.CellFormat)().ElementAt(CInt(cell.StyleIndex.Value)).CloneNode(True), S.CellFormat)
+                                                                        Dim border = CType(styles.Borders.Elements(Of S.Border)().ElementAt(CInt(format.BorderId.Value)).CloneNode(True), S.Border)
+                                                                        border.LeftBorder.Style = S.BorderStyleValues.Thick
+                                                                        styles.Borders.Append(border)
+                                                                        format.BorderId = CUInt(styles.Borders.ChildElements.Count - 1)
+                                                                        styles.CellFormats.Append(format)
+                                                                        cell.StyleIndex = CUInt(styles.CellFormats.ChildElements.Count - 1)
+                                                                    End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub LastRowOfTheDepartmentColumnIsChecked()
+        Assert.False(GradeChangedAnswer(5, 6, 1, TestMode.Practice, Sub(d) CellOf(d, "成績最優秀者", "F25").CellFormula.Text = "LEFT(成績最優秀者一覧[[#This Row],[社員コード]],3)"))
     End Sub
 
 End Class

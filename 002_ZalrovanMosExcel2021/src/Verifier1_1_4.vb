@@ -35,9 +35,9 @@ Public Class Verifier1_1_4
                         Elements(Of SheetProperties).
                         FirstOrDefault
 
-    ' Without SheetProperties no fit-to-page flag can be set, so the page setup must carry an
-    ' explicit Scale value.
-    If shpworksheetWork Is Nothing Then
+    ' Without SheetProperties or their PageSetupProperties no fit-to-page flag is set, so the page
+    ' setup must carry an explicit Scale value.
+    If shpworksheetWork Is Nothing OrElse shpworksheetWork.PageSetupProperties Is Nothing Then
       Dim psWork = WorkDocument.GetPageSetup(workSheetIndex)
       If psWork Is Nothing Then
         Return False
@@ -71,11 +71,11 @@ Public Class Verifier1_1_4
       Dim psWork = WorkDocument.GetPageSetup(workSheetIndex)
       Dim psAns = AnswerDocument.GetPageSetup(answerSheetIndex)
 
-      If Not IsSameVal_OpenXmlSimpleType(psWork.FitToHeight, psAns.FitToHeight) Then
+      If Not IsSameVal_OpenXmlSimpleType(psWork?.FitToHeight, psAns.FitToHeight) Then
         Return False
       End If
 
-      If Not IsSameVal_OpenXmlSimpleType(psWork.FitToWidth, psAns.FitToWidth) Then
+      If Not IsSameVal_OpenXmlSimpleType(psWork?.FitToWidth, psAns.FitToWidth) Then
         Return False
       End If
 

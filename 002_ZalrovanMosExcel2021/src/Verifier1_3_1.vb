@@ -41,7 +41,7 @@ Public Class Verifier1_3_1
     ''' </summary>
     Private Function IsSameCellFormat(ByVal workSheetIndex As Integer, answerSheetIndex As Integer, ByVal rowIndex As Integer, ByVal columnIndex As Integer) As Boolean
         Dim workStyle As CellStyle = Me.WorkDocument.GetCellStyle(workSheetIndex, rowIndex, columnIndex)
-        Dim answerStyle As CellStyle = Me.WorkDocument.GetCellStyle(answerSheetIndex, rowIndex, columnIndex)
+        Dim answerStyle As CellStyle = Me.AnswerDocument.GetCellStyle(answerSheetIndex, rowIndex, columnIndex)
 
 
         If Not Me.IsSameCellAlignment(workSheetIndex, rowIndex, columnIndex, answerSheetIndex) Then Return False

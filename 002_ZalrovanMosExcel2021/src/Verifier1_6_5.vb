@@ -100,7 +100,8 @@ Public Class Verifier1_6_5
                 Return False
             End If
 
-        ElseIf Not IsExistEither(workDescriptionAttribute.LocalName, workDescriptionAttribute.LocalName) Then
+        ElseIf Not IsExistEither(workDescriptionAttribute.LocalName, answerDescriptionAttribute.LocalName) _
+            And Not workDescriptionAttribute.LocalName Is Nothing And Not answerDescriptionAttribute.LocalName Is Nothing Then
             ' The description is compared the same way, with a missing value treated as empty
             ' text.
             Dim wDescription As String = String.Empty

@@ -66,6 +66,8 @@ Public Class Verifier1_7_1
             ElseIf workTableColumn Is Nothing AndAlso Not answerTableColumn.TotalsRowFunction Is Nothing Then
                 '列名が異なる。
                 Return False
+            ElseIf workTableColumn Is Nothing Then
+                Continue For
             End If
 
             '集計行のチェック
@@ -76,7 +78,7 @@ Public Class Verifier1_7_1
                 ' For example, if the answer totals 年齢 with another function and the work uses
                 ' CountNumbers, this column still passes.
                 If workTableColumn.Name.Value.Equals(BasicTraining) OrElse workTableColumn.Name.Value.Equals(AppliedTraining) Then
-                    If Not workTableColumn.TotalsRowFunction.Value = DocumentFormat.OpenXml.Spreadsheet.TotalsRowFunctionValues.CountNumbers Then
+                    If workTableColumn.TotalsRowFunction Is Nothing OrElse Not workTableColumn.TotalsRowFunction.Value = DocumentFormat.OpenXml.Spreadsheet.TotalsRowFunctionValues.CountNumbers Then
                         '集計方法が異なる。
                         Return False
                     End If

@@ -30,10 +30,10 @@ Public Class Verifier2_7_1
                 _expectedFormulaBaseList.Add("CONCATENATE(C{0},E{0},""@bp**.co.jp"")")
                 _expectedFormulaBaseList.Add("_xlfn.CONCATENATE(C{0},E{0},""@bp**.co.jp"")")
 
-                ' TEXTJOIN must use an empty delimiter. Its second argument can be
-                ' Boolean.TrueString ("True") or left blank.
-                _expectedFormulaBaseList.Add("TEXTJOIN(""""," & Boolean.TrueString & ",C{0},E{0},""@bp**.co.jp"")")
-                _expectedFormulaBaseList.Add("TEXTJOIN(""""," & ",C{0},E{0},""@bp**.co.jp"")")
+                ' TEXTJOIN must use an empty delimiter. Its second argument can be TRUE or left
+                ' blank. The file always stores it with the _xlfn. prefix.
+                _expectedFormulaBaseList.Add("_xlfn.TEXTJOIN("""",TRUE,C{0},E{0},""@bp**.co.jp"")")
+                _expectedFormulaBaseList.Add("_xlfn.TEXTJOIN("""",,C{0},E{0},""@bp**.co.jp"")")
             End If
             Return _expectedFormulaBaseList
         End Get

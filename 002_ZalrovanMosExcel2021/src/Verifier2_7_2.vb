@@ -53,6 +53,7 @@ Public Class Verifier2_7_2
                 _expectedFormulaBaseList.Add("INT(RAND()*20)+1")
                 _expectedFormulaBaseList.Add("INT(20*RAND())+1")
                 _expectedFormulaBaseList.Add("1+INT(20*RAND())")
+                _expectedFormulaBaseList.Add("1+INT(RAND()*20)")
             End If
             Return _expectedFormulaBaseList
         End Get

@@ -71,6 +71,10 @@ Public Class Verifier3_3_4
         Dim workBarChartSeries As BarChartSeries = workChartSpace.Descendants(Of BarChartSeries)().FirstOrDefault()
         Dim answerBarChartSeries As BarChartSeries = answerBarChart.Descendants(Of BarChartSeries)().FirstOrDefault()
 
+        If workBarChartSeries Is Nothing Then
+            Return False
+        End If
+
         'グラフ要素「シリーズの書式設定」「シェイプの書式設定」の確認
         If Not IsSameShapeProperty(workBarChartSeries.ChartShapeProperties, answerBarChartSeries.ChartShapeProperties) Then
             Return False

@@ -35,7 +35,7 @@ Public Class Verifier3_4_1
                     '双方ない場合は次の処理に移る(規定値を利用している)
                     Continue For
                 Else
-                    If IsSameAlignment(workCellStyleFormat.Alignment, answerCellStyleFormat.Alignment) = False Then Return False
+                    If IsSameAlignment(workCellStyleFormat?.Alignment, answerCellStyleFormat?.Alignment) = False Then Return False
                 End If
             Next
         Next

@@ -55,6 +55,7 @@ Public Class Verifier3_4_3
             If workTableColumn Is Nothing Then
                 If answerTableColumn.TotalsRowLabel IsNot Nothing Then Return False
                 If answerTableColumn.TotalsRowFunction IsNot Nothing Then Return False
+                Continue For
             End If
 
             '集計行ラベルを確認する

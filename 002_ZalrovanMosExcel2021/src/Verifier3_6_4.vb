@@ -98,6 +98,7 @@ Public Class Verifier3_6_4
         Dim workCategoryAxisData As CategoryAxisData = workChart.Descendants(Of CategoryAxisData)().FirstOrDefault()
         Dim answerCategoryAxisData As CategoryAxisData = answerChart.Descendants(Of CategoryAxisData)().FirstOrDefault()
 
+        If workCategoryAxisData?.StringReference Is Nothing Then Return False
         Dim workCategoryFormula As String = workCategoryAxisData.StringReference.Formula.Text
         Dim answerCategoryFormula As String = answerCategoryAxisData.StringReference.Formula.Text
 

@@ -83,7 +83,7 @@ Public Class Verifier4_2_6
             If Not _wv1.Equals(_wv2) Then
                 Return False
             End If
-        ElseIf Not IsExistEither(yWD.LocalName, yWD.LocalName) Then
+        ElseIf Not IsExistEither(yWD.LocalName, yAD.LocalName) And (yWD.LocalName IsNot Nothing And yAD.LocalName IsNot Nothing) Then
             Dim _wv1 As String = String.Empty
             Dim _wv2 As String = String.Empty
 

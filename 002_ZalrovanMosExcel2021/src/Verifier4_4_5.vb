@@ -100,6 +100,8 @@ Public Class Verifier4_4_5
                 If Not answer.Style.Value.Equals(BorderStyleValues) Then Return False
             End If
 
+            If answer.Style IsNot Nothing AndAlso work.Style IsNot Nothing Then Return False
+
         End If
 
         Return True

@@ -28,6 +28,7 @@ Public Class Verifier4_7_3
 
         Dim answerTables = AnswerDocument.GetTables(answerSheetIndex)
         Dim answerTable = answerTables.FirstOrDefault(Function(t) t.Reference.Value.Equals(TargetAddress))
+        If workTable Is Nothing Then Return False
 
         ' Equal column counts keep answerTableColumns(index) in range in the loop below.
         If Not IsSameVal_OpenXmlSimpleType(workTable.TableColumns.Count, answerTable.TableColumns.Count, Nothing) Then Return False

@@ -44,6 +44,9 @@ Public Class Verifier5_4_2
 		Dim workTable As Table = workTables.FirstOrDefault(Function(t) t.Reference.Value.Equals(TargetAddress))
 		Dim answerTables = AnswerDocument.GetTables(answerSheetIndex)
 		Dim answerTable As Table = answerTables.FirstOrDefault(Function(t) t.Reference.Value.Equals(TargetAddress))
+		If workTable Is Nothing Then
+			Return False
+		End If
 		Dim workColumns = workTable.TableColumns.Elements(Of TableColumn)()
 		Dim answerColumns = answerTable.TableColumns.Elements(Of TableColumn)()
 		' Columns are paired by position, so the column counts must match first.

@@ -38,8 +38,8 @@ Public Class Verifier5_6_1
         End If
 
         '所属（F列）の数式チェック
-        For rowIndex As Integer = 3 To 21 + 1
-            ' Column F is checked on rows 3 through 22 (21 + 1). The first row that fails ends the
+        For rowIndex As Integer = 4 To 25
+            ' Column F is checked on the data rows 4 through 25. The first row that fails ends the
             ' whole check.
             Dim expectedFormulaList As New List(Of String)
             For Each expectedFormulaBase In ExpectedFormulaBaseList
