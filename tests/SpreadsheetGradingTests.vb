@@ -1,6 +1,7 @@
 Imports System.IO
 Imports ClosedXML.Excel
 Imports Zalrovan.Mos.Excel2021
+Imports Xl = DocumentFormat.OpenXml.Spreadsheet
 
 ''' <summary>
 ''' Grades Verifier classes end to end through isSuccess, as the program does, with a work workbook
@@ -74,6 +75,16 @@ Public Class SpreadsheetGradingTests
                                                         s.Range("A1:A2").CreateTable().Theme = theme
                                                     End Sub
         Assert.Equal({True, False}, Grade(Function() New Verifier1_1_1(), "顧客リスト", table(XLTableTheme.TableStyleMedium9), table(XLTableTheme.TableStyleLight1)))
+    End Sub
+
+    <Fact>
+    Public Sub PastedMemberCountsMustMatchTheAnswer()
+        Assert.False(GradeChangedAnswer(3, 3, 1, TestMode.Practice,
+            Sub(d)
+                Dim sheet = d.WorkbookPart.Workbook.Descendants(Of Xl.Sheet)().First(Function(s) s.Name = "会員数増減")
+                Dim part = CType(d.WorkbookPart.GetPartById(sheet.Id), DocumentFormat.OpenXml.Packaging.WorksheetPart)
+                part.Worksheet.Descendants(Of Xl.Cell)().First(Function(c) c.CellReference = "B3").CellValue.Text = "390"
+            End Sub))
     End Sub
 
 End Class

@@ -11,7 +11,7 @@ Public Class Verifier1_5_1
     Protected Overrides Function VerifyInner() As Boolean
 
         Dim newSheetIndex As Integer = Me.WorkDocument.GetSheetIndex(TargetSheetName)
-        Dim answerSheetIndex As Integer = Me.WorkDocument.GetSheetIndex(TargetSheetName)
+        Dim answerSheetIndex As Integer = Me.AnswerDocument.GetSheetIndex(TargetSheetName)
 
         ' The learner's sheet must contain a merge for A1:C1.
         Dim workMerge As MergeCell = Me.WorkDocument.GetMergeCell(newSheetIndex, TargetAddress)

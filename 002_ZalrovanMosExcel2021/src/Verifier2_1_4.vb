@@ -155,29 +155,29 @@ Public Class Verifier2_1_4
 
         ' The label's rich-text body must match on rotation, overflow and the vertical setting,
         ' and then on its text.
-        Dim workBodyProperties As BodyProperties = workDisplayUnitsLabel.ChartText.RichText.BodyProperties
-        Dim answerBodyProperties As BodyProperties = answerDisplayUnitsLabel.ChartText.RichText.BodyProperties
+        Dim workBodyProperties As BodyProperties = workDisplayUnitsLabel.ChartText?.RichText?.BodyProperties
+        Dim answerBodyProperties As BodyProperties = answerDisplayUnitsLabel.ChartText?.RichText?.BodyProperties
 
-        If IsSameVal_OpenXmlSimpleType(workBodyProperties.Rotation, answerBodyProperties.Rotation, Nothing) = False Then
+        If IsSameVal_OpenXmlSimpleType(workBodyProperties?.Rotation, answerBodyProperties?.Rotation, Nothing) = False Then
             Return False
-        ElseIf IsSameVal_OpenXmlSimpleType(workBodyProperties.VerticalOverflow, answerBodyProperties.VerticalOverflow, Nothing) = False Then
+        ElseIf IsSameVal_OpenXmlSimpleType(workBodyProperties?.VerticalOverflow, answerBodyProperties?.VerticalOverflow, Nothing) = False Then
             Return False
-        ElseIf IsSameVal_OpenXmlSimpleType(workBodyProperties.Vertical, answerBodyProperties.Vertical, Nothing) = False Then
+        ElseIf IsSameVal_OpenXmlSimpleType(workBodyProperties?.Vertical, answerBodyProperties?.Vertical, Nothing) = False Then
             Return False
-        ElseIf workDisplayUnitsLabel.ChartText.RichText.InnerText.Equals(answerDisplayUnitsLabel.ChartText.RichText.InnerText) = False Then
+        ElseIf workDisplayUnitsLabel.ChartText?.RichText?.InnerText <> answerDisplayUnitsLabel.ChartText?.RichText?.InnerText Then
             Return False
         End If
 
         ' The label's text properties hold a second set of body properties. These are compared on
         ' the same three attributes, but not on text.
-        workBodyProperties = workDisplayUnitsLabel.TextProperties.BodyProperties
-        answerBodyProperties = answerDisplayUnitsLabel.TextProperties.BodyProperties
+        workBodyProperties = workDisplayUnitsLabel.TextProperties?.BodyProperties
+        answerBodyProperties = answerDisplayUnitsLabel.TextProperties?.BodyProperties
 
-        If IsSameVal_OpenXmlSimpleType(workBodyProperties.Rotation, answerBodyProperties.Rotation, Nothing) = False Then
+        If IsSameVal_OpenXmlSimpleType(workBodyProperties?.Rotation, answerBodyProperties?.Rotation, Nothing) = False Then
             Return False
-        ElseIf IsSameVal_OpenXmlSimpleType(workBodyProperties.VerticalOverflow, answerBodyProperties.VerticalOverflow, Nothing) = False Then
+        ElseIf IsSameVal_OpenXmlSimpleType(workBodyProperties?.VerticalOverflow, answerBodyProperties?.VerticalOverflow, Nothing) = False Then
             Return False
-        ElseIf IsSameVal_OpenXmlSimpleType(workBodyProperties.Vertical, answerBodyProperties.Vertical, Nothing) = False Then
+        ElseIf IsSameVal_OpenXmlSimpleType(workBodyProperties?.Vertical, answerBodyProperties?.Vertical, Nothing) = False Then
             Return False
         End If
 

@@ -28,7 +28,7 @@ Public Class Verifier3_2_2
         End If
 
         Dim workCellStyle As CellStyle = WorkDocument.GetCellStyle(workSheetIndex, 3, SpreadsheetDocument.GetColumnNumberFromLetter("J"))
-        Dim answerCellStyle As CellStyle = WorkDocument.GetCellStyle(answerSheetIndex, 3, SpreadsheetDocument.GetColumnNumberFromLetter("J"))
+        Dim answerCellStyle As CellStyle = AnswerDocument.GetCellStyle(answerSheetIndex, 3, SpreadsheetDocument.GetColumnNumberFromLetter("J"))
 
         '問題の指示通り修正されていること
         If Not IsSameCellAlignment(workSheetIndex, 3, SpreadsheetDocument.GetColumnNumberFromLetter("J"),
@@ -82,7 +82,7 @@ Public Class Verifier3_2_2
         End If
 
         Dim workCellStyle As CellStyle = WorkDocument.GetCellStyle(TargetRealSheetindex, 3, SpreadsheetDocument.GetColumnNumberFromLetter("J"))
-        Dim answerCellStyle As CellStyle = WorkDocument.GetCellStyle(answerSheetIndex, 3, SpreadsheetDocument.GetColumnNumberFromLetter("J"))
+        Dim answerCellStyle As CellStyle = AnswerDocument.GetCellStyle(answerSheetIndex, 3, SpreadsheetDocument.GetColumnNumberFromLetter("J"))
 
         '問題の指示通り修正されていること
         If Not IsSameCellAlignment(TargetRealSheetindex, 3, SpreadsheetDocument.GetColumnNumberFromLetter("J"),

@@ -35,8 +35,7 @@ Public Class Verifier3_2_4
         'シートの「xl/worksheets/sheetX.xml」にタブ色要素がないこと。
         Dim sheetProperties As SheetProperties =
             WorkDocument.GetWorkSheet(workSheetIndex).Elements(Of SheetProperties).FirstOrDefault()
-        ' Any sheetPr element fails, not only one holding a tab colour.
-        If sheetProperties IsNot Nothing Then
+        If sheetProperties?.TabColor IsNot Nothing Then
             Return False
         End If
 

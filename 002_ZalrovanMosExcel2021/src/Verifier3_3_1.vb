@@ -23,6 +23,10 @@ Public Class Verifier3_3_1
         'シート「会員数増減」
         'セル範囲「B2.B14」に貼り付けられるテーブル内容が、意匠と配置を除いて問題の指示通り修正されていること。
         For i As Integer = 2 To 14
+            If Not IsSameString(workSheetIndex, answerSheetIndex, i, "B") Then
+                Return False
+            End If
+
             If Not IsSameCellStyle(workSheetIndex, i, SpreadsheetDocument.GetColumnNumberFromLetter("B"), answerSheetIndex) Then
                 Return False
             End If

@@ -46,8 +46,8 @@ Public Class Verifier3_3_5
             Dim answerOpenXmlChartsSeries = answerSeriesList.Item(cnt)
 
             '系列
-            If workOpenXmlChartsSeries.SeriesText.StringReference.Formula.InnerText <>
-                answerOpenXmlChartsSeries.SeriesText.StringReference.Formula.InnerText Then Return False
+            If workOpenXmlChartsSeries.SeriesText?.StringReference?.Formula?.InnerText <>
+                answerOpenXmlChartsSeries.SeriesText?.StringReference?.Formula?.InnerText Then Return False
             '項目軸データ
             If workOpenXmlChartsSeries.Elements(Of CategoryAxisData)().FirstOrDefault.StringReference.Formula.InnerText _
                                                                                 <> answerOpenXmlChartsSeries.Elements(Of CategoryAxisData)().FirstOrDefault.StringReference.Formula.InnerText Then Return False

@@ -139,8 +139,8 @@ Public Class Verifier3_4_2
     Private Function IsSameCellFormulaA1(ByVal workSheetIndex As Integer, ByVal tableColumnIndex As Integer) As Boolean
         Dim columnNum = SpreadsheetDocument.GetColumnNumberFromLetter(TableColumnLetterList.Item(tableColumnIndex))
 
-        ' The list is cumulative. On row 10 it holds both structured forms plus F4*E4, E4*F4
-        ' through F10*E10, E10*F10.
+        ' On each row the list holds both structured forms plus that row's two products, e.g.
+        ' F10*E10 and E10*F10 on row 10.
         Dim formulaList As New List(Of String)
 
         '数式候補をそのまま追加する
@@ -154,6 +154,7 @@ Public Class Verifier3_4_2
             formulaList.Add(String.Format(FTimesE, rowNum))
             formulaList.Add(String.Format(ETimesF, rowNum))
             If Not IsSameFormulaA1(workSheetIndex, rowNum, columnNum, formulaList, SheetIndexType.Number) Then Return False
+            formulaList.RemoveRange(ExpectedFormulaList.Count, 2)
         Next
 
         Return True
