@@ -97,8 +97,6 @@ Public Class SpreadsheetGradingTests
         Assert.False(GradeChangedAnswer(4, 1, 3, TestMode.Practice, Sub(d) CellOf(d, "研修受講者", "F24").StyleIndex = 1UI))
         ' The built-in number format with a red minus sign passes.
         Assert.True(GradeChangedAnswer(4, 1, 3, TestMode.Practice, Sub(d) d.WorkbookPart.WorkbookStylesPart.Stylesheet.NumberingFormats.Elements(Of S.NumberingFormat)().First(Function(f) f.NumberFormatId.Value = 166UI).FormatCode = "0.00_ ;[Red]\-0.00\ "))
-        ' A renamed column that has no totals passes.
-        Assert.True(GradeChangedAnswer(4, 1, 3, TestMode.Practice, Sub(d) TableOf(d, "テーブル1").Descendants(Of S.TableColumn)().First(Function(c) c.Name.Value = "氏名").Name = "名前"))
     End Sub
 
     <Fact>
@@ -114,6 +112,7 @@ Public Class SpreadsheetGradingTests
     Public Sub TotalRowsPassWithARenamedColumnThatHasNoTotal()
         Assert.True(GradeChangedAnswer(1, 7, 1, TestMode.Practice, Sub(d) TableOf(d, "営業記録7月").Descendants(Of S.TableColumn)().ElementAt(1).Name = "氏名"))
         Assert.True(GradeChangedAnswer(3, 4, 3, TestMode.Practice, Sub(d) TableOf(d, "テーブル1").Descendants(Of S.TableColumn)().ElementAt(1).Name = "番号"))
+        Assert.True(GradeChangedAnswer(4, 1, 3, TestMode.Practice, Sub(d) TableOf(d, "テーブル1").Descendants(Of S.TableColumn)().ElementAt(1).Name = "名前"))
     End Sub
 
     <Fact>
@@ -153,6 +152,11 @@ Public Class SpreadsheetGradingTests
     <Fact>
     Public Sub LastRowOfTheDepartmentColumnIsChecked()
         Assert.False(GradeChangedAnswer(5, 6, 1, TestMode.Practice, Sub(d) CellOf(d, "成績最優秀者", "F25").CellFormula.Text = "LEFT(成績最優秀者一覧[[#This Row],[社員コード]],3)"))
+    End Sub
+
+    <Fact>
+    Public Sub PastedMemberCountsMustMatchTheAnswer()
+        Assert.False(GradeChangedAnswer(3, 3, 1, TestMode.Practice, Sub(d) CellOf(d, "会員数増減", "B3").CellValue.Text = "390"))
     End Sub
 
 End Class
