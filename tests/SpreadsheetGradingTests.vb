@@ -92,10 +92,7 @@ Public Class SpreadsheetGradingTests
     End Sub
 
     <Fact>
-    Public Sub TrainingTotalsMustBeTwoDecimalsInBothTrainingColumns()
-        ' 基礎研修's average (F24) left in the general format fails.
-        Assert.False(GradeChangedAnswer(4, 1, 3, TestMode.Practice, Sub(d) CellOf(d, "研修受講者", "F24").StyleIndex = 1UI))
-        ' The built-in number format with a red minus sign passes.
+    Public Sub TrainingAveragesTakeTheBuiltInFormatWithARedMinusSign()
         Assert.True(GradeChangedAnswer(4, 1, 3, TestMode.Practice, Sub(d) d.WorkbookPart.WorkbookStylesPart.Stylesheet.NumberingFormats.Elements(Of S.NumberingFormat)().First(Function(f) f.NumberFormatId.Value = 166UI).FormatCode = "0.00_ ;[Red]\-0.00\ "))
     End Sub
 

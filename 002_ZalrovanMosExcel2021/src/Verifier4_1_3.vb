@@ -8,7 +8,7 @@ Public Class Verifier4_1_3
     Private Const TargetSheetName As String = "研修受講者"
 
     '' 前問で引っ張ってくる
-    Private Const TargetAddress As String = "A3:G24"
+    Private Const TargetAddress As String = "A3:H24"
 
     Private Const BasicTraining As String = "基礎研修"
     Private Const AppliedTraining As String = "応用研修"
@@ -50,10 +50,10 @@ Public Class Verifier4_1_3
         '' テーブルの集計行
         If Not IsSameTableTotalRow(workTable, answerTable) Then Return False
 
-        ' Row 24 is the last row of the A3:G24 table, where the totals row sits.
-        If Not IsSameCellStyle(workSheetIndex, 24, SpreadsheetDocument.GetColumnNumberFromLetter("F"), answerSheetIndex, ExpectedNumberFormats, False) Then Return False
-
+        ' Row 24 is the last row of the A3:H24 table, where the totals row sits.
         If Not IsSameCellStyle(workSheetIndex, 24, SpreadsheetDocument.GetColumnNumberFromLetter("G"), answerSheetIndex, ExpectedNumberFormats, False) Then Return False
+
+        If Not IsSameCellStyle(workSheetIndex, 24, SpreadsheetDocument.GetColumnNumberFromLetter("H"), answerSheetIndex, ExpectedNumberFormats, False) Then Return False
 
         Return True
     End Function
