@@ -25,7 +25,7 @@ Public Class Verifier1_2_5
         Get
             If (_expectedCatFormulaList Is Nothing) Then
                 _expectedCatFormulaList = New List(Of String)
-                _expectedCatFormulaList.Add("(緑町注文数分析!$H$3$H$7)")
+                _expectedCatFormulaList.Add("(緑町注文数分析!$H$3:$H$7)")
             End If
 
             Return _expectedCatFormulaList
@@ -36,7 +36,7 @@ Public Class Verifier1_2_5
         Get
             If (_expectedValFormulaList Is Nothing) Then
                 _expectedValFormulaList = New List(Of String)
-                _expectedValFormulaList.Add("(緑町注文数分析!$I$3$I$7)")
+                _expectedValFormulaList.Add("(緑町注文数分析!$I$3:$I$7)")
             End If
 
             Return _expectedValFormulaList
