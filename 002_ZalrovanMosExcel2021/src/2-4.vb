@@ -122,7 +122,7 @@ Public Class Verifier2_4_4
         If work Is Nothing AndAlso answer Is Nothing Then
             Return True
         Else
-            Return work IsNot Nothing AndAlso answer IsNot Nothing AndAlso work.InnerXml.Equals(answer.InnerXml)
+            Return Not IsExistEither(work, answer) AndAlso work.InnerXml.Equals(answer.InnerXml)
         End If
     End Function
 
@@ -305,7 +305,7 @@ Public Class Verifier2_4_5
         If work Is Nothing AndAlso answer Is Nothing Then
             Return True
         Else
-            Return work IsNot Nothing AndAlso answer IsNot Nothing AndAlso work.InnerXml.Equals(answer.InnerXml)
+            Return Not IsExistEither(work, answer) AndAlso work.InnerXml.Equals(answer.InnerXml)
         End If
     End Function
 

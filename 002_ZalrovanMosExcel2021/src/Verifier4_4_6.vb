@@ -110,7 +110,8 @@ Public Class Verifier4_4_6
     ''' count as the same; absent on one side only, as different.
     ''' </summary>
     Private Function IsSameDataLables(workDataLables As DataLabels, answerDataLables As DataLabels) As Boolean
-        If workDataLables Is Nothing OrElse answerDataLables Is Nothing Then Return workDataLables Is Nothing AndAlso answerDataLables Is Nothing
+        If workDataLables Is Nothing AndAlso answerDataLables Is Nothing Then Return True
+        If IsExistEither(workDataLables, answerDataLables) Then Return False
         ' ラベル位置
         If Not IsSameVal_OpenXmlLeafElement(workDataLables.GetFirstChild(Of DataLabelPosition)(), answerDataLables.GetFirstChild(Of DataLabelPosition)()) Then
             Return False
