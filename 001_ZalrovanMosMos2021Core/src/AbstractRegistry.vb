@@ -72,9 +72,9 @@ Public MustInherit Class AbstractRegistry(Of T)
             If keyByRegistry Is Nothing Then
                 Return Nothing
             End If
-            Dim dbName = CType(keyByRegistry.GetValue(Me.Name), T)
+            Dim value = CType(keyByRegistry.GetValue(Me.Name), T)
             keyByRegistry.Close()
-            Return dbName
+            Return value
         End Using
     End Function
 
@@ -100,14 +100,14 @@ Public MustInherit Class AbstractRegistry(Of T)
     ''' A missing Key is created first and then reopened writable for the write.
     ''' </summary>
     Public Sub SetValueToRegistry(ByVal value As T)
-        Using dbNameKey As RegistryKey = Registry.CurrentUser.OpenSubKey(Me.Key, True)
-            If dbNameKey Is Nothing Then
+        Using keyByRegistry As RegistryKey = Registry.CurrentUser.OpenSubKey(Me.Key, True)
+            If keyByRegistry Is Nothing Then
                 Registry.CurrentUser.CreateSubKey(Me.Key).Close()
-                Using saveDbNameKey As RegistryKey = Registry.CurrentUser.OpenSubKey(Me.Key, True)
-                    saveDbNameKey.SetValue(Me.Name, value)
+                Using createdKey As RegistryKey = Registry.CurrentUser.OpenSubKey(Me.Key, True)
+                    createdKey.SetValue(Me.Name, value)
                 End Using
             Else
-                dbNameKey.SetValue(Me.Name, value)
+                keyByRegistry.SetValue(Me.Name, value)
             End If
         End Using
     End Sub
@@ -116,31 +116,31 @@ Public MustInherit Class AbstractRegistry(Of T)
         Dim tv As Dictionary(Of String, Object) = New Dictionary(Of String, Object)()
         Dim subKey As String = String.Format("{0}\{1}", Key, Name)
         Dim deleteKey As Boolean = False
-        Using dbNameKey As RegistryKey = Registry.CurrentUser.OpenSubKey(subKey, True)
-            If dbNameKey Is Nothing Then
+        Using subKeyByRegistry As RegistryKey = Registry.CurrentUser.OpenSubKey(subKey, True)
+            If subKeyByRegistry Is Nothing Then
                 ' The subkey is created even when values is Nothing; deleteKey removes it
                 ' again below.
                 Registry.CurrentUser.CreateSubKey(subKey).Close()
                 If values Is Nothing Then
                     deleteKey = True
                 Else
-                    Using saveDbNameKey As RegistryKey = Registry.CurrentUser.OpenSubKey(subKey, True)
+                    Using createdSubKey As RegistryKey = Registry.CurrentUser.OpenSubKey(subKey, True)
                         For Each pair As KeyValuePair(Of String, Object) In values
-                            saveDbNameKey.SetValue(pair.Key, pair.Value)
+                            createdSubKey.SetValue(pair.Key, pair.Value)
                         Next
                     End Using
                 End If
             Else
                 ' Existing values are cleared first, so a restore replaces the set rather than
                 ' merging into it. Child subkeys are left as they are.
-                For Each n As String In dbNameKey.GetValueNames()
-                    dbNameKey.DeleteValue(n, False)
+                For Each n As String In subKeyByRegistry.GetValueNames()
+                    subKeyByRegistry.DeleteValue(n, False)
                 Next
                 If values Is Nothing Then
                     deleteKey = True
                 Else
                     For Each pair As KeyValuePair(Of String, Object) In values
-                        dbNameKey.SetValue(pair.Key, pair.Value)
+                        subKeyByRegistry.SetValue(pair.Key, pair.Value)
                     Next
                 End If
             End If
