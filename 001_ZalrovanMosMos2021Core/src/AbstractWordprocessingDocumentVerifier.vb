@@ -311,8 +311,8 @@ Public MustInherit Class AbstractWordprocessingDocumentVerifier
                 Return False
             End If
         Else
-            For Each workRunStyle In document.Body.Descendants(Of DocumentFormat.OpenXml.Wordprocessing.ParagraphStyleId).Where(Function(pprs) workStyle.StyleId.Value.Equals(pprs.Val.Value))
-                Dim paragraph = workRunStyle.Ancestors(Of DocumentFormat.OpenXml.Wordprocessing.Paragraph).FirstOrDefault
+            For Each workParagraphStyle In document.Body.Descendants(Of DocumentFormat.OpenXml.Wordprocessing.ParagraphStyleId).Where(Function(pprs) workStyle.StyleId.Value.Equals(pprs.Val.Value))
+                Dim paragraph = workParagraphStyle.Ancestors(Of DocumentFormat.OpenXml.Wordprocessing.Paragraph).FirstOrDefault
                 If paragraph IsNot Nothing AndAlso exclusionParagraphs.Contains(paragraph) Then
                     Continue For
                 End If

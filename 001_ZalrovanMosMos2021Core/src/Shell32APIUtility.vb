@@ -22,9 +22,9 @@ Public Class Shell32APIUtility
         Catch ex As InvalidCastException
             ' If the interface cast fails, the same shell is reached late-bound through its
             ' ProgID.
-            Dim shell = System.Type.GetTypeFromProgID("Shell.Application")
-            shellObject = Activator.CreateInstance(shell)
-            folder = CType(shell.InvokeMember("NameSpace", System.Reflection.BindingFlags.InvokeMethod, Nothing, shellObject, New Object() {file.DirectoryName}), Shell32.Folder)
+            Dim shellType = System.Type.GetTypeFromProgID("Shell.Application")
+            shellObject = Activator.CreateInstance(shellType)
+            folder = CType(shellType.InvokeMember("NameSpace", System.Reflection.BindingFlags.InvokeMethod, Nothing, shellObject, New Object() {file.DirectoryName}), Shell32.Folder)
         End Try
 
         ' シェル情報を取得
