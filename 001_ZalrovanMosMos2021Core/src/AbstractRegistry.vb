@@ -113,7 +113,6 @@ Public MustInherit Class AbstractRegistry(Of T)
     End Sub
 
     Public Sub SetValuesToRegistry(ByVal values As Dictionary(Of String, Object))
-        Dim tv As Dictionary(Of String, Object) = New Dictionary(Of String, Object)()
         Dim subKey As String = String.Format("{0}\{1}", Key, Name)
         Dim deleteKey As Boolean = False
         Using subKeyByRegistry As RegistryKey = Registry.CurrentUser.OpenSubKey(subKey, True)

@@ -300,10 +300,7 @@ Public Class User32APIUtility
 
     ' Kill the ControlBox (the little x in the corner) and all associated menu items.
     Public Shared Sub UserForm_Initialize(ByVal hwnd As Long)
-        Dim classname As String
         Dim hMenu As IntPtr
-        ' CLASSNAME:=THUNDERDFRAME
-        classname = "ThunderDFrame"
 
         ' The Long handle becomes an IntPtr. In a 32-bit process, values outside the Int32
         ' range throw OverflowException.

@@ -30,7 +30,6 @@ Public Class VerifierFactory
 
         Dim testNumber = taskRow.ProjectRow.TestRow.Number
         Dim projectNumber = taskRow.ProjectRow.Number
-        Dim taskNumber = taskRow.Number
 
         If Not _verifiers.ContainsKey(testNumber) Then
             _verifiers.Add(testNumber, New Dictionary(Of Integer, Dictionary(Of MosDataSet.TaskRow, AbstractVerifier)))
@@ -41,7 +40,6 @@ Public Class VerifierFactory
         End If
 
         If Not _verifiers(testNumber)(projectNumber).ContainsKey(taskRow) Then
-            Dim obj As New List(Of AbstractVerifier)
             ' For example, test 3, project 2, task 5 gives "Verifier3_2_5". The "0" format
             ' writes the number without padding.
             Dim className = String.Format(VerifierClassNameFormat, testNumber, projectNumber.ToString("0"), taskRow.Number.ToString("0"))
