@@ -534,9 +534,7 @@ Public MustInherit Class AbstractVerifier
         ' An odd number of crossings means inside. For the square (0,0),(10,0),(10,10),(0,10) and
         ' the point (5,5), only the edge at X=10 lies to the right of the point, so the count is 1
         ' and the point is inside. An empty list gives 0, so the point is outside.
-        Dim result As Integer = intersectCount Mod 2
-
-        If result = 1 Then
+        If intersectCount Mod 2 = 1 Then
             Return True
         End If
         Return False

@@ -62,11 +62,9 @@ Public MustInherit Class AbstractWordprocessingDocumentVerifier
     ''' <param name="docuemnt">Wordドキュメント</param>
     ''' <returns>指示文</returns>
     Protected Function GetInstructionText(ByVal docuemnt As WordprocessingDocument) As String
-        Dim body As DocumentFormat.OpenXml.Wordprocessing.Body
         Dim sb As New System.Text.StringBuilder
-        body = docuemnt.Body
 
-        For Each element In body.ChildElements
+        For Each element In docuemnt.Body.ChildElements
             '説明文は、表形式
             If TypeOf element Is DocumentFormat.OpenXml.Wordprocessing.Table Then
                 Exit For
@@ -162,8 +160,7 @@ Public MustInherit Class AbstractWordprocessingDocumentVerifier
     ''' <param name="id">ヘッダーのID</param>
     ''' <returns></returns>
     Protected Function GetHeader(ByVal document As WordprocessingDocument, ByVal id As String) As DocumentFormat.OpenXml.Wordprocessing.Header
-        Dim part = DirectCast(document.Document.MainDocumentPart.GetPartById(id), DocumentFormat.OpenXml.Packaging.HeaderPart)
-        Return part.Header
+        Return DirectCast(document.Document.MainDocumentPart.GetPartById(id), DocumentFormat.OpenXml.Packaging.HeaderPart).Header
     End Function
 
     ''' <summary>
@@ -173,8 +170,7 @@ Public MustInherit Class AbstractWordprocessingDocumentVerifier
     ''' <param name="id">フッターのID</param>
     ''' <returns></returns>
     Protected Function GetFooter(ByVal document As WordprocessingDocument, ByVal id As String) As DocumentFormat.OpenXml.Wordprocessing.Footer
-        Dim part = DirectCast(document.Document.MainDocumentPart.GetPartById(id), DocumentFormat.OpenXml.Packaging.FooterPart)
-        Return part.Footer
+        Return DirectCast(document.Document.MainDocumentPart.GetPartById(id), DocumentFormat.OpenXml.Packaging.FooterPart).Footer
     End Function
 
     ''' <summary>
@@ -266,11 +262,9 @@ Public MustInherit Class AbstractWordprocessingDocumentVerifier
     ''' are still skipped, because only direct children of the body are visited.
     ''' </summary>
     Protected Function GetText(ByVal docuemnt As WordprocessingDocument) As String
-        Dim body As DocumentFormat.OpenXml.Wordprocessing.Body
         Dim sb As New System.Text.StringBuilder
-        body = docuemnt.Body
 
-        For Each element In body.ChildElements
+        For Each element In docuemnt.Body.ChildElements
             If TypeOf element Is DocumentFormat.OpenXml.Wordprocessing.Paragraph Then
                 For Each run In element.Elements(Of DocumentFormat.OpenXml.Wordprocessing.Run)
                     Dim tx = run.Elements(Of DocumentFormat.OpenXml.Wordprocessing.Text).FirstOrDefault
@@ -289,8 +283,7 @@ Public MustInherit Class AbstractWordprocessingDocumentVerifier
     ''' Delegates to ParagraphWrapper, which takes the document as well as the paragraph.
     ''' </summary>
     Protected Function GetText(document As WordprocessingDocument, ByVal paragraph As DocumentFormat.OpenXml.Wordprocessing.Paragraph) As String
-        Dim paragraphWrapper = New WordprocessingDocument.ParagraphWrapper(document, paragraph)
-        Return paragraphWrapper.Text
+        Return New WordprocessingDocument.ParagraphWrapper(document, paragraph).Text
     End Function
 
 
