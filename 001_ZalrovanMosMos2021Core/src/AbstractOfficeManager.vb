@@ -123,8 +123,7 @@ Public MustInherit Class AbstractOfficeManager
             '初期状態を設定
             LogUtility.WriteEntry(System.Reflection.MethodBase.GetCurrentMethod, "Officeアプリケーションデフォルト値を設定", TraceEventType.Information)
             If beforeStatus Is Nothing Then
-                Dim status As AbstractStatus = NewDefaultStatus()
-                SetStatus(status)
+                SetStatus(NewDefaultStatus())
             Else
                 ' A status from an earlier session replaces the defaults, for example the
                 ' LastStatus of another manager.
@@ -157,8 +156,7 @@ Public MustInherit Class AbstractOfficeManager
         Me.StartingStatus = NewCurrentStatus(False)
 
         ' A status from an earlier session replaces the defaults, as in Open.
-        Dim status As AbstractStatus = If(lastStatus, NewDefaultStatus())
-        SetStatus(status)
+        SetStatus(If(lastStatus, NewDefaultStatus()))
 
         LogUtility.WriteEntry(System.Reflection.MethodBase.GetCurrentMethod, "End", TraceEventType.Information)
     End Sub
@@ -448,11 +446,9 @@ Public MustInherit Class AbstractOfficeManager
                 Dim value As Object = hklm.GetValue(name)
                 If value Is Nothing = False Then
                     If IO.Path.HasExtension(value.ToString) = True Then
-                        Dim fi As New FileInfo(value.ToString)
-                        Return fi.Exists
+                        Return New FileInfo(value.ToString).Exists
                     Else
-                        Dim ddi As New DirectoryInfo(value.ToString)
-                        Return ddi.Exists
+                        Return New DirectoryInfo(value.ToString).Exists
                     End If
                 End If
             End If

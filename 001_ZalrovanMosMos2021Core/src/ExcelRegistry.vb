@@ -34,8 +34,7 @@ Public Class ExcelRegistry(Of T)
         ' The cache is keyed by the converted name, not by key, so the key of the first
         ' request for a name wins.
         If Not values.ContainsKey(name) Then
-            Dim newValue As ExcelRegistry(Of T) = New ExcelRegistry(Of T)(key, name)
-            values.Add(name, newValue)
+            values.Add(name, New ExcelRegistry(Of T)(key, name))
         End If
         Return values(name)
     End Function

@@ -30,8 +30,7 @@ Public Class PageSetupRegistry(Of T)
     Private Shared Function GetRegistryValue(key As String, name As String) As PageSetupRegistry(Of T)
         name = ToPropertyName(name)
         If Not values.ContainsKey(name) Then
-            Dim newValue As PageSetupRegistry(Of T) = New PageSetupRegistry(Of T)(key, name)
-            values.Add(name, newValue)
+            values.Add(name, New PageSetupRegistry(Of T)(key, name))
         End If
         Return values(name)
     End Function

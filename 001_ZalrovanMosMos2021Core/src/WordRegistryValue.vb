@@ -35,8 +35,7 @@ Public Class WordRegistryValue(Of T)
     Private Shared Function GetRegistryValue(key As String, name As String) As WordRegistryValue(Of T)
         name = ToPropertyName(name)
         If Not values.ContainsKey(name) Then
-            Dim newValue As WordRegistryValue(Of T) = New WordRegistryValue(Of T)(key, name)
-            values.Add(name, newValue)
+            values.Add(name, New WordRegistryValue(Of T)(key, name))
         End If
         Return values(name)
     End Function
