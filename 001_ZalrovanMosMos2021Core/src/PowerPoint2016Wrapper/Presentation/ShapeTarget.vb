@@ -61,8 +61,7 @@ Namespace PowerPoint2016Wrapper.Presentation
 
                 ' Each read builds a fresh Slide wrapper, which constructs its whole shape tree,
                 ' comments, frames and layout.
-                Dim slide As New Slide(Me.Document, (Me.Source.Ancestors(Of DP.Slide)).FirstOrDefault)
-                Return slide.ShapeTree.GetShapeById(Me.Source.ShapeId)
+                Return New Slide(Me.Document, (Me.Source.Ancestors(Of DP.Slide)).FirstOrDefault).ShapeTree.GetShapeById(Me.Source.ShapeId)
             End Get
         End Property
 

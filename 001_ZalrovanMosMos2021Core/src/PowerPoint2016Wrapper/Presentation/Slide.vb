@@ -230,9 +230,7 @@ Namespace PowerPoint2016Wrapper.Presentation
         End Property
 
         Private Function GetSlideLayoutSource(slide As DP.Slide) As DP.SlideLayout
-            Dim slidePart As DPa.SlidePart = slide.SlidePart
-            Dim slideLayoutPart As DPa.SlideLayoutPart = slidePart.SlideLayoutPart
-            Return slideLayoutPart.RootElement
+            Return slide.SlidePart.SlideLayoutPart.RootElement
         End Function
 
         ''' <summary>
