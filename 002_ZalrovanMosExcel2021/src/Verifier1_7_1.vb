@@ -14,8 +14,8 @@ Public Class Verifier1_7_1
     ''' Names of the two columns whose totals function may differ from the answer, provided the
     ''' work uses CountNumbers.
     ''' </summary>
-    Const BasicTraining = "年齢"
-    Const AppliedTraining = "区分"
+    Const AgeColumnName = "年齢"
+    Const CategoryColumnName = "区分"
 
     Protected Overrides Function VerifyInner() As Boolean
         'Workbookを取得する
@@ -77,7 +77,7 @@ Public Class Verifier1_7_1
             ElseIf Not IsSameVal_OpenXmlSimpleType(answerTableColumn.TotalsRowFunction, workTableColumn.TotalsRowFunction, Nothing) Then
                 ' For example, if the answer totals 年齢 with another function and the work uses
                 ' CountNumbers, this column still passes.
-                If workTableColumn.Name.Value.Equals(BasicTraining) OrElse workTableColumn.Name.Value.Equals(AppliedTraining) Then
+                If workTableColumn.Name.Value.Equals(AgeColumnName) OrElse workTableColumn.Name.Value.Equals(CategoryColumnName) Then
                     If workTableColumn.TotalsRowFunction Is Nothing OrElse Not workTableColumn.TotalsRowFunction.Value = DocumentFormat.OpenXml.Spreadsheet.TotalsRowFunctionValues.CountNumbers Then
                         '集計方法が異なる。
                         Return False
