@@ -8,24 +8,24 @@ Public Class Verifier1_5_5
     Private Const TargetSheetName As String = "利用分析"
 
     Protected Overrides Function VerifyInner() As Boolean
-        Dim stdSheetIndex As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
-        Dim stdAnswerSheetIndex As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
+        Dim workSheetIndex As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
+        Dim answerSheetIndex As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
 
-        Dim stdCharts As IEnumerable(Of ChartPart) = WorkDocument.GetChartParts(stdSheetIndex)
-        If stdCharts Is Nothing Then
+        Dim workCharts As IEnumerable(Of ChartPart) = WorkDocument.GetChartParts(workSheetIndex)
+        If workCharts Is Nothing Then
             Return False
         End If
         ' The first chart containing a pie chart is taken on each side, and other charts on the
         ' sheet are ignored.
-        Dim stdChart = stdCharts.FirstOrDefault(Function(c) c.ChartSpace.Descendants(Of PieChart)().Count <> 0)
-        Dim answerCharts = AnswerDocument.GetChartParts(stdAnswerSheetIndex)
+        Dim workChart = workCharts.FirstOrDefault(Function(c) c.ChartSpace.Descendants(Of PieChart)().Count <> 0)
+        Dim answerCharts = AnswerDocument.GetChartParts(answerSheetIndex)
         Dim answerChart = answerCharts.FirstOrDefault(Function(c) c.ChartSpace.Descendants(Of PieChart)().Count <> 0)
 
-        Dim stdChartStyleId = WorkDocument.GetChartStyleId(stdChart)
+        Dim workChartStyleId = WorkDocument.GetChartStyleId(workChart)
         Dim answerChartStyleId = AnswerDocument.GetChartStyleId(answerChart)
 
         ' Only the chart style id is compared. Series, data and titles play no part here.
-        If answerChartStyleId.Equals(stdChartStyleId) = False Then
+        If answerChartStyleId.Equals(workChartStyleId) = False Then
             Return False
         End If
 

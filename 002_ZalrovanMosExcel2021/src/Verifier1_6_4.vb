@@ -7,20 +7,20 @@ Public Class Verifier1_6_4
     Private Const TargetSheetName As String = "ランキング分析"
 
     Protected Overrides Function VerifyInner() As Boolean
-        Dim stdSheetIndex As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
-        Dim stdAnswerSheetIndex As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
+        Dim workSheetIndex As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
+        Dim answerSheetIndex As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
 
-        Dim workPlotAreas = WorkDocument.GetPlotAreas(stdSheetIndex)
+        Dim workPlotAreas = WorkDocument.GetPlotAreas(workSheetIndex)
         ' The first plot area containing a radar chart is used, and any other charts on the sheet
         ' are ignored.
-        Dim stdPlotArea = workPlotAreas.FirstOrDefault(Function(t) t.Descendants(Of RadarChart).Count <> 0)
-        If stdPlotArea Is Nothing Then
+        Dim workPlotArea = workPlotAreas.FirstOrDefault(Function(t) t.Descendants(Of RadarChart).Count <> 0)
+        If workPlotArea Is Nothing Then
             Return False
         End If
-        Dim stdChart = stdPlotArea.Elements(Of RadarChart).FirstOrDefault
-        Dim stdSeriesList = stdChart.Elements(Of RadarChartSeries)().ToList()
+        Dim workChart = workPlotArea.Elements(Of RadarChart).FirstOrDefault
+        Dim workSeriesList = workChart.Elements(Of RadarChartSeries)().ToList()
 
-        Dim answerPlotAreas = AnswerDocument.GetPlotAreas(stdAnswerSheetIndex)
+        Dim answerPlotAreas = AnswerDocument.GetPlotAreas(answerSheetIndex)
         Dim answerPlotArea = answerPlotAreas.FirstOrDefault(Function(t) t.Descendants(Of RadarChart).Count <> 0)
         If answerPlotArea Is Nothing Then
             Return False
@@ -29,22 +29,22 @@ Public Class Verifier1_6_4
         Dim answerSeriesList As List(Of RadarChartSeries) = answerChart.Elements(Of RadarChartSeries).ToList()
 
         ' The series counts must be equal before the series are paired by position.
-        If stdSeriesList.Count <> answerSeriesList.Count Then
+        If workSeriesList.Count <> answerSeriesList.Count Then
             Return False
         End If
         ' Series are paired by index, so the learner's series must appear in the same order as the
         ' answer's. Each pair must reference the same name, category and value ranges. These are
         ' compared as formula text, so the cell values themselves are not read.
-        For i = 0 To stdSeriesList.Count - 1
-            Dim stdSeries = stdSeriesList(i)
+        For i = 0 To workSeriesList.Count - 1
+            Dim workSeries = workSeriesList(i)
             Dim answerSeries = answerSeriesList(i)
-            If stdSeries.SeriesText.StringReference.Formula.InnerText <> answerSeries.SeriesText.StringReference.Formula.InnerText Then
+            If workSeries.SeriesText.StringReference.Formula.InnerText <> answerSeries.SeriesText.StringReference.Formula.InnerText Then
                 Return False
             End If
-            If stdSeries.Elements(Of CategoryAxisData).FirstOrDefault.StringReference.Formula.InnerText <> answerSeries.Elements(Of CategoryAxisData).FirstOrDefault.StringReference.Formula.InnerText Then
+            If workSeries.Elements(Of CategoryAxisData).FirstOrDefault.StringReference.Formula.InnerText <> answerSeries.Elements(Of CategoryAxisData).FirstOrDefault.StringReference.Formula.InnerText Then
                 Return False
             End If
-            If stdSeries.Elements(Of Values).FirstOrDefault.NumberReference.Formula.InnerText <> answerSeries.Elements(Of Values).FirstOrDefault.NumberReference.Formula.InnerText Then
+            If workSeries.Elements(Of Values).FirstOrDefault.NumberReference.Formula.InnerText <> answerSeries.Elements(Of Values).FirstOrDefault.NumberReference.Formula.InnerText Then
                 Return False
             End If
         Next
