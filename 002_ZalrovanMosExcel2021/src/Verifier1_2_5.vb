@@ -72,10 +72,10 @@ Public Class Verifier1_2_5
     ''' </summary>
     Private Function IsSameGraphFormula(ByVal workChart As Chart, ByVal answerChart As Chart) As Boolean
         Dim workCategoryAxisData As CategoryAxisData = workChart.Descendants(Of CategoryAxisData).FirstOrDefault
-        Dim answerValueAxisData As CategoryAxisData = answerChart.Descendants(Of CategoryAxisData).FirstOrDefault
+        Dim answerCategoryAxisData As CategoryAxisData = answerChart.Descendants(Of CategoryAxisData).FirstOrDefault
         If workCategoryAxisData?.StringReference Is Nothing Then Return False
         Dim workCategoryAxisDataFormulaText As String = workCategoryAxisData.StringReference.Formula.Text
-        Dim answerCategoryAxisDataFormulaText As String = answerValueAxisData.StringReference.Formula.Text
+        Dim answerCategoryAxisDataFormulaText As String = answerCategoryAxisData.StringReference.Formula.Text
 
         If workCategoryAxisDataFormulaText.Equals(answerCategoryAxisDataFormulaText) = False Then
             If Me.ExpectedCatFormulaList.Contains(workCategoryAxisDataFormulaText) = False Then
