@@ -39,22 +39,22 @@ Public Class Verifier1_7_2
         End If
 
         '期待値の準備
-        Dim regexList As New List(Of String)()
+        Dim expectedFormulaList As New List(Of String)()
 
-        For Each fm In ExpectedFormulaBaseList
+        For Each formulaBase In ExpectedFormulaBaseList
             ' String.Format with no arguments returns the text unchanged. A brace added to a
             ' pattern would throw.
-            regexList.Add(String.Format(fm))
+            expectedFormulaList.Add(String.Format(formulaBase))
         Next
 
         ' Row 4, column I.
         If Not IsSameFormulaA1(workSheetIndex, 4,
-                        SpreadsheetDocument.GetColumnNumberFromLetter("I"), answerSheetIndex, regexList) Then
+                        SpreadsheetDocument.GetColumnNumberFromLetter("I"), answerSheetIndex, expectedFormulaList) Then
             'セルの数式比較
             Return False
         End If
 
-        regexList.Clear()
+        expectedFormulaList.Clear()
 
         Return True
     End Function
