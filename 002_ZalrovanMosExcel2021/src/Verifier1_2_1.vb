@@ -70,15 +70,15 @@ Public Class Verifier1_2_1
     ' 1-based, hence the +1. For example, an answer width of 12.0 with a range of 0.5 accepts
     ' 11.5 to 12.5.
     If (answer Is Nothing) Xor (work Is Nothing) Then
-      Dim ws = WorkOfficeDocument.Worksheet(sheetIndex + 1)
-      Dim wc = ws.Column(col)
-      Dim rangeWidth = wc.Width
+      Dim workWorksheet = WorkOfficeDocument.Worksheet(sheetIndex + 1)
+      Dim workColumn = workWorksheet.Column(col)
+      Dim workWidth = workColumn.Width
 
-      Dim as1 = AnswerOfficeDocument.Worksheet(answerSheetIndex + 1)
-      Dim ac1 = as1.Column(col)
-      Dim dAnsBase = ac1.Width
+      Dim answerWorksheet = AnswerOfficeDocument.Worksheet(answerSheetIndex + 1)
+      Dim answerColumn = answerWorksheet.Column(col)
+      Dim answerWidth = answerColumn.Width
 
-      Return dAnsBase - allowRange <= rangeWidth AndAlso dAnsBase + allowRange >= rangeWidth
+      Return answerWidth - allowRange <= workWidth AndAlso answerWidth + allowRange >= workWidth
 
     End If
 
