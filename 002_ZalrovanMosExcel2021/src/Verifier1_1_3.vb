@@ -145,9 +145,7 @@ Public Class Verifier1_1_3
 
       ' This must be True when only one side has Filters, because fcw.Filters is read below
       ' whenever the answer has them.
-      Dim nan = IsExistEither(Of Filters)(fcw.Filters, fca.Filters)
-
-      If nan Then
+      If IsExistEither(Of Filters)(fcw.Filters, fca.Filters) Then
         Return False
       End If
 
@@ -169,9 +167,7 @@ Public Class Verifier1_1_3
 
       End If
 
-      Dim nanc = IsExistEither(Of CustomFilters)(fcw.CustomFilters, fca.CustomFilters)
-
-      If nanc Then
+      If IsExistEither(Of CustomFilters)(fcw.CustomFilters, fca.CustomFilters) Then
         Return False
       End If
 
