@@ -14,23 +14,23 @@ Public Class Verifier2_7_4
     ''' There are two separate lists so that each cell accepts only the formula for its own
     ''' defined name.
     ''' </summary>
-    Private Shared _expectedFormulaBaseList1 As List(Of String)
-    Private Shared _expectedFormulaBaseList2 As List(Of String)
+    Private Shared _expectedBasicTrainingFormulaList As List(Of String)
+    Private Shared _expectedAppliedTrainingFormulaList As List(Of String)
 
     ''' <summary>
     ''' 正解となる数式のパターンの一覧
     ''' </summary>
     ''' <returns></returns>
-    Private ReadOnly Property ExpectedFormulaBaseList1() As List(Of String)
+    Private ReadOnly Property ExpectedBasicTrainingFormulaList() As List(Of String)
         Get
-            If _expectedFormulaBaseList1 Is Nothing Then
-                _expectedFormulaBaseList1 = New List(Of String)
+            If _expectedBasicTrainingFormulaList Is Nothing Then
+                _expectedBasicTrainingFormulaList = New List(Of String)
 
                 ' Only the named-range form is listed here. A direct cell range is not among
                 ' the accepted forms.
-                _expectedFormulaBaseList1.Add("AVERAGE(基礎研修)")
+                _expectedBasicTrainingFormulaList.Add("AVERAGE(基礎研修)")
             End If
-            Return _expectedFormulaBaseList1
+            Return _expectedBasicTrainingFormulaList
         End Get
     End Property
 
@@ -38,14 +38,14 @@ Public Class Verifier2_7_4
     ''' 正解となる数式のパターンの一覧
     ''' </summary>
     ''' <returns></returns>
-    Private ReadOnly Property ExpectedFormulaBaseList2() As List(Of String)
+    Private ReadOnly Property ExpectedAppliedTrainingFormulaList() As List(Of String)
         Get
-            If _expectedFormulaBaseList2 Is Nothing Then
-                _expectedFormulaBaseList2 = New List(Of String)
+            If _expectedAppliedTrainingFormulaList Is Nothing Then
+                _expectedAppliedTrainingFormulaList = New List(Of String)
 
-                _expectedFormulaBaseList2.Add("AVERAGE(応用研修)")
+                _expectedAppliedTrainingFormulaList.Add("AVERAGE(応用研修)")
             End If
-            Return _expectedFormulaBaseList2
+            Return _expectedAppliedTrainingFormulaList
         End Get
     End Property
 
@@ -61,8 +61,8 @@ Public Class Verifier2_7_4
 
         ' I4 is checked against the first list and J4 against the second, so if the two names
         ' are swapped both cells fail.
-        If Not IsSameFormulaA1(workSheetIndex, 4, SpreadsheetDocument.GetColumnNumberFromLetter("I"), answerSheetIndex, ExpectedFormulaBaseList1) Then Return False
-        If Not IsSameFormulaA1(workSheetIndex, 4, SpreadsheetDocument.GetColumnNumberFromLetter("J"), answerSheetIndex, ExpectedFormulaBaseList2) Then Return False
+        If Not IsSameFormulaA1(workSheetIndex, 4, SpreadsheetDocument.GetColumnNumberFromLetter("I"), answerSheetIndex, ExpectedBasicTrainingFormulaList) Then Return False
+        If Not IsSameFormulaA1(workSheetIndex, 4, SpreadsheetDocument.GetColumnNumberFromLetter("J"), answerSheetIndex, ExpectedAppliedTrainingFormulaList) Then Return False
 
         Return True
     End Function
