@@ -20,15 +20,15 @@ Public Class Verifier2_4_4
     Protected Overrides Function VerifyInner() As Boolean
         ' Only a missing sheet in the learner's workbook fails here. The answer index is used
         ' as returned.
-        Dim workSheet As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
-        Dim answerSheet As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
+        Dim workSheetIndex As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
+        Dim answerSheetIndex As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
 
-        If workSheet < 0 Then              'シートがない場合
+        If workSheetIndex < 0 Then              'シートがない場合
             Return False
         End If
         ' Only the first line chart on each sheet is compared. Any further charts are ignored.
-        Dim workLineChart = WorkDocument.GetLineCharts(workSheet).FirstOrDefault()
-        Dim answerLineChart = AnswerDocument.GetLineCharts(answerSheet).FirstOrDefault()
+        Dim workLineChart = WorkDocument.GetLineCharts(workSheetIndex).FirstOrDefault()
+        Dim answerLineChart = AnswerDocument.GetLineCharts(answerSheetIndex).FirstOrDefault()
         If Not IsSameLineChart(workLineChart, answerLineChart) Then
             Return False
         End If
@@ -193,14 +193,14 @@ Public Class Verifier2_4_5
     ''' </summary>
     ''' <returns>検証を通る場合はTrueを返す。それ以外はFalseを返す。</returns>
     Protected Overrides Function VerifyInner() As Boolean
-        Dim workSheet As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
-        Dim answerSheet As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
+        Dim workSheetIndex As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
+        Dim answerSheetIndex As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
 
-        If workSheet < 0 Then              'シートがない場合
+        If workSheetIndex < 0 Then              'シートがない場合
             Return False
         End If
-        Dim workLineChart = WorkDocument.GetLineCharts(workSheet).FirstOrDefault()
-        Dim answerLineChart = AnswerDocument.GetLineCharts(answerSheet).FirstOrDefault()
+        Dim workLineChart = WorkDocument.GetLineCharts(workSheetIndex).FirstOrDefault()
+        Dim answerLineChart = AnswerDocument.GetLineCharts(answerSheetIndex).FirstOrDefault()
         ' MyBase bypasses this class's own IsSameLineChart. The relaxed standard-mode rules
         ' below apply only to VerifyRealInner.
         If Not MyBase.IsSameLineChart(workLineChart, answerLineChart) Then
@@ -217,14 +217,14 @@ Public Class Verifier2_4_5
     Protected Overrides Function VerifyRealInner() As Boolean
         ' This is the standard-mode check. It is the same as VerifyInner except for the
         ' line-chart comparison.
-        Dim workSheet As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
-        Dim answerSheet As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
+        Dim workSheetIndex As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
+        Dim answerSheetIndex As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
 
-        If workSheet < 0 Then              'シートがない場合
+        If workSheetIndex < 0 Then              'シートがない場合
             Return False
         End If
-        Dim workLineChart = WorkDocument.GetLineCharts(workSheet).FirstOrDefault()
-        Dim answerLineChart = AnswerDocument.GetLineCharts(answerSheet).FirstOrDefault()
+        Dim workLineChart = WorkDocument.GetLineCharts(workSheetIndex).FirstOrDefault()
+        Dim answerLineChart = AnswerDocument.GetLineCharts(answerSheetIndex).FirstOrDefault()
         If Not IsSameLineChart(workLineChart, answerLineChart) Then
             Return False
         End If

@@ -36,10 +36,10 @@ Public Class Verifier2_5_1
     ''' <returns>検証を通る場合はTrueを返す。それ以外はFalseを返す。</returns>
     Protected Overrides Function VerifyInner() As Boolean
 
-        Dim workSheet As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
-        Dim answerSheet As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
+        Dim workSheetIndex As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
+        Dim answerSheetIndex As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
 
-        If workSheet < 0 Then              'シートがない場合
+        If workSheetIndex < 0 Then              'シートがない場合
             Return False
         End If
 
@@ -51,16 +51,16 @@ Public Class Verifier2_5_1
                 ' Each row gets both accepted spellings with its own row number filled in.
                 expectedFormulaList.Add(String.Format(item, rowNo))
             Next
-            If Not IsSameFormulaA1(workSheet, rowNo, column, answerSheet, expectedFormulaList) Then
+            If Not IsSameFormulaA1(workSheetIndex, rowNo, column, answerSheetIndex, expectedFormulaList) Then
                 Return False
             End If
         Next
 
-        If Not IsSameFormulaA1(workSheet, 5, SpreadsheetDocument.GetColumnNumberFromLetter("K"), Nothing, SheetIndexType.Work) Then
+        If Not IsSameFormulaA1(workSheetIndex, 5, SpreadsheetDocument.GetColumnNumberFromLetter("K"), Nothing, SheetIndexType.Work) Then
             Return False
         End If
         ' Row 49 lies one row past the checked range.
-        If Not IsSameFormulaA1(workSheet, 49, SpreadsheetDocument.GetColumnNumberFromLetter("K"), Nothing, SheetIndexType.Work) Then
+        If Not IsSameFormulaA1(workSheetIndex, 49, SpreadsheetDocument.GetColumnNumberFromLetter("K"), Nothing, SheetIndexType.Work) Then
             Return False
         End If
         Return True
@@ -107,19 +107,19 @@ Public Class Verifier2_5_2
     ''' <returns>検証を通る場合はTrueを返す。それ以外はFalseを返す。</returns>
     Protected Overrides Function VerifyInner() As Boolean
 
-        Dim workSheet As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
-        Dim answerSheet As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
+        Dim workSheetIndex As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
+        Dim answerSheetIndex As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
 
-        If workSheet < 0 Then              'シートがない場合
+        If workSheetIndex < 0 Then              'シートがない場合
             Return False
         End If
 
-        Dim workDefinedNames = WorkDocument.GetDefinedNames(workSheet)
+        Dim workDefinedNames = WorkDocument.GetDefinedNames(workSheetIndex)
         ' A learner's workbook with no defined names fails outright.
         If workDefinedNames Is Nothing Then
             Return False
         End If
-        Dim answerDefinedNames = AnswerDocument.GetDefinedNames(answerSheet)
+        Dim answerDefinedNames = AnswerDocument.GetDefinedNames(answerSheetIndex)
 
         ' Every listed answer name needs a learner name with the same text and the same
         ' reference. Extra learner names are allowed.
@@ -189,16 +189,16 @@ Public Class Verifier2_5_3
     ''' <returns>検証を通る場合はTrueを返す。それ以外はFalseを返す。</returns>
     Protected Overrides Function VerifyInner() As Boolean
 
-        Dim workSheet As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
-        Dim answerSheet As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
+        Dim workSheetIndex As Integer = WorkDocument.GetSheetIndex(TargetSheetName)
+        Dim answerSheetIndex As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
 
-        If workSheet < 0 Then              'シートがない場合
+        If workSheetIndex < 0 Then              'シートがない場合
             Return False
         End If
 
         'RowPageBreak
-        Dim workRowBreaks = WorkDocument.GetRowBreaks(workSheet)
-        Dim answerRowBreaks = AnswerDocument.GetRowBreaks(answerSheet)
+        Dim workRowBreaks = WorkDocument.GetRowBreaks(workSheetIndex)
+        Dim answerRowBreaks = AnswerDocument.GetRowBreaks(answerSheetIndex)
 
         ' A sheet with no row page breaks fails.
         If workRowBreaks Is Nothing Then               'RowPageBreaksがない場合にはNGとする
