@@ -158,8 +158,8 @@ Public Class Verifier3_1_1
             '列数チェック
             If wTCs.Count <> aTCs.Count Then Return False
             '列名チェック
-            For Each aTC In wTCs
-                If aTCs.FirstOrDefault(Function(c) c.Name.Value.Equals(aTC.Name.Value)) Is Nothing Then Return False
+            For Each wTC In wTCs
+                If aTCs.FirstOrDefault(Function(c) c.Name.Value.Equals(wTC.Name.Value)) Is Nothing Then Return False
             Next
         Else
             'チェック対象とする列名の検査

@@ -53,10 +53,10 @@ Public Class Verifier3_2_4
         End If
 
         '問題の指示通り倍率が修正されていること
-        Dim actualScale As UInteger = 2
+        Dim permissibleRange As UInteger = 2
         ' The answer's scale is passed first here, then the learner's, with 2 as the third
         ' argument.
-        If Not IsSameVal_OpenXmlSimpleType(answerPageSetup.Scale, workPageSetup.Scale, actualScale) Then
+        If Not IsSameVal_OpenXmlSimpleType(answerPageSetup.Scale, workPageSetup.Scale, permissibleRange) Then
             Return False
         End If
 

@@ -54,49 +54,49 @@ Public Class Verifier3_5_2
 
 
         'シートビュー
-        Dim sheetView As SheetViews = workSheet.SheetViews
-        Dim answerSheetView As SheetViews = answerSheet.SheetViews
+        Dim workSheetViews As SheetViews = workSheet.SheetViews
+        Dim answerSheetViews As SheetViews = answerSheet.SheetViews
 
         ' A different number of sheet views fails before any pane is compared.
-        If sheetView.Count() <> answerSheetView.Count() Then
+        If workSheetViews.Count() <> answerSheetViews.Count() Then
             Return False
         End If
 
         '行・列の固定
-        Dim pane As SheetView = sheetView.Elements(Of SheetView)().FirstOrDefault()
-        Dim answerPane As SheetView = answerSheetView.Elements(Of SheetView)().FirstOrDefault()
+        Dim workSheetView As SheetView = workSheetViews.Elements(Of SheetView)().FirstOrDefault()
+        Dim answerSheetView As SheetView = answerSheetViews.Elements(Of SheetView)().FirstOrDefault()
 
         ' No view on either side counts as a match and ends the comparison.
-        If pane Is Nothing AndAlso answerPane Is Nothing Then
+        If workSheetView Is Nothing AndAlso answerSheetView Is Nothing Then
             Return True
         End If
 
-        If IsExistEither(pane, answerPane) Then
+        If IsExistEither(workSheetView, answerSheetView) Then
             Return False
         End If
 
         ' No pane on either side means nothing is frozen in both, which passes without comparing
         ' split values.
-        If pane.Pane Is Nothing AndAlso answerPane.Pane Is Nothing Then
+        If workSheetView.Pane Is Nothing AndAlso answerSheetView.Pane Is Nothing Then
             Return True
         End If
 
-        If IsExistEither(pane.Pane, answerPane.Pane) Then
+        If IsExistEither(workSheetView.Pane, answerSheetView.Pane) Then
             Return False
         End If
 
         '固定された行/列の配置方向
-        If Not IsSameVal_OpenXmlSimpleType(pane.Pane.State, answerPane.Pane.State, Nothing) Then
+        If Not IsSameVal_OpenXmlSimpleType(workSheetView.Pane.State, answerSheetView.Pane.State, Nothing) Then
             Return False
         End If
 
         '固定された行数
-        If Not IsSameVal_OpenXmlSimpleType(pane.Pane.VerticalSplit, answerPane.Pane.VerticalSplit, Nothing) Then
+        If Not IsSameVal_OpenXmlSimpleType(workSheetView.Pane.VerticalSplit, answerSheetView.Pane.VerticalSplit, Nothing) Then
             Return False
         End If
 
         '固定された列数
-        If Not IsSameVal_OpenXmlSimpleType(pane.Pane.HorizontalSplit, answerPane.Pane.HorizontalSplit, Nothing) Then
+        If Not IsSameVal_OpenXmlSimpleType(workSheetView.Pane.HorizontalSplit, answerSheetView.Pane.HorizontalSplit, Nothing) Then
             Return False
         End If
 
