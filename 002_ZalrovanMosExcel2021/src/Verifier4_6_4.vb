@@ -14,11 +14,11 @@ Public Class Verifier4_6_4
     ''' <summary>検証処理本体</summary>
     Protected Overrides Function VerifyInner() As Boolean
         ' 5月の売上と6月の売上表を「移動店舗売上集計」シートに移動
-        If Me.IsExistsTable(Me.WorkDocument, TargetSheetNameA, TargetAddressA) = False Then Return False
-        If Me.IsExistsTable(Me.WorkDocument, TargetSheetNameB, TargetAddressB) = False Then Return False
+        If Me.IsSheetWithoutTable(Me.WorkDocument, TargetSheetNameA, TargetAddressA) = False Then Return False
+        If Me.IsSheetWithoutTable(Me.WorkDocument, TargetSheetNameB, TargetAddressB) = False Then Return False
         ' This passes when both month sheets exist with no table at A3:B15, and the summary
         ' sheet is missing or has a table at A3:C16.
-        If Me.IsExistsTable(Me.WorkDocument, TargetSheetNameC, TargetAddressC) = True Then Return False
+        If Me.IsSheetWithoutTable(Me.WorkDocument, TargetSheetNameC, TargetAddressC) = True Then Return False
 
         Return True
 
@@ -28,7 +28,7 @@ Public Class Verifier4_6_4
     ''' True only when the sheet exists and has no table whose reference equals Address exactly.
     ''' A missing sheet gives False.
     ''' </summary>
-    Private Function IsExistsTable(Spreadsheet As SpreadsheetDocument, SheetName As String, Address As String) As Boolean
+    Private Function IsSheetWithoutTable(Spreadsheet As SpreadsheetDocument, SheetName As String, Address As String) As Boolean
 
         Dim sheetIndex = Spreadsheet.GetSheetIndex(SheetName)
         If sheetIndex < 0 Then Return False
