@@ -23,12 +23,12 @@ Public Class Verifier4_1_1
     End Property
 
     Protected Overrides Function VerifyInner() As Boolean
-        Dim workSheet = WorkDocument.GetSheetIndex(TargetSheetName)
-        Dim answerSheet = AnswerDocument.GetSheetIndex(TargetSheetName)
+        Dim workSheetIndex = WorkDocument.GetSheetIndex(TargetSheetName)
+        Dim answerSheetIndex = AnswerDocument.GetSheetIndex(TargetSheetName)
 
         ' Only the structured-reference form is listed for G2, so a plain-range COUNTA is not
         ' among the accepted formulas.
-        If Not IsSameFormulaA1(workSheet, 2, "G", answerSheet, ExpectedFormulaList) Then Return False
+        If Not IsSameFormulaA1(workSheetIndex, 2, "G", answerSheetIndex, ExpectedFormulaList) Then Return False
 
         Return True
     End Function

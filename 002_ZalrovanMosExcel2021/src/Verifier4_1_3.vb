@@ -63,8 +63,8 @@ Public Class Verifier4_1_3
 
         If workTable Is Nothing Then Return False
 
-        Dim work = workTable.TableStyleInfo
-        Dim answer = answerTable.TableStyleInfo
+        Dim workTableStyleInfo = workTable.TableStyleInfo
+        Dim answerTableStyleInfo = answerTable.TableStyleInfo
 
         '' 集計行表示
         If Not IsSameVal_OpenXmlSimpleType(answerTable.TotalsRowShown, workTable.TotalsRowShown, Nothing) Then Return False

@@ -59,42 +59,42 @@ Public Class Verifier4_2_6
         ' Attributes are found by local name. OpenXmlAttribute is a structure, so a missing
         ' attribute yields a default value whose LocalName and Value are Nothing instead of a null
         ' reference.
-        Dim yWT As OpenXmlAttribute = workProp.NonVisualDrawingProperties.GetAttributes().FirstOrDefault(Function(a) a.LocalName.Equals("title"))
-        Dim yAT As OpenXmlAttribute = ansProp.NonVisualDrawingProperties.GetAttributes().FirstOrDefault(Function(a) a.LocalName.Equals("title"))
-        Dim yWD As OpenXmlAttribute = workProp.NonVisualDrawingProperties.GetAttributes().FirstOrDefault(Function(a) a.LocalName.Equals("descr"))
-        Dim yAD As OpenXmlAttribute = ansProp.NonVisualDrawingProperties.GetAttributes().FirstOrDefault(Function(a) a.LocalName.Equals("descr"))
+        Dim workTitle As OpenXmlAttribute = workProp.NonVisualDrawingProperties.GetAttributes().FirstOrDefault(Function(a) a.LocalName.Equals("title"))
+        Dim answerTitle As OpenXmlAttribute = ansProp.NonVisualDrawingProperties.GetAttributes().FirstOrDefault(Function(a) a.LocalName.Equals("title"))
+        Dim workDescription As OpenXmlAttribute = workProp.NonVisualDrawingProperties.GetAttributes().FirstOrDefault(Function(a) a.LocalName.Equals("descr"))
+        Dim answerDescription As OpenXmlAttribute = ansProp.NonVisualDrawingProperties.GetAttributes().FirstOrDefault(Function(a) a.LocalName.Equals("descr"))
 
         ' Filling in both title and description fails; only one of them is expected.
-        If yWT.Value IsNot Nothing AndAlso yWD.Value IsNot Nothing Then Return False
+        If workTitle.Value IsNot Nothing AndAlso workDescription.Value IsNot Nothing Then Return False
 
         ' The title branch needs a title attribute on both sides. A missing value is compared as
         ' an empty string.
-        If Not IsExistEither(yWT.LocalName, yAT.LocalName) And (yWT.LocalName IsNot Nothing And yAT.LocalName IsNot Nothing) Then
-            Dim _wv1 As String = String.Empty
-            Dim _wv2 As String = String.Empty
+        If Not IsExistEither(workTitle.LocalName, answerTitle.LocalName) And (workTitle.LocalName IsNot Nothing And answerTitle.LocalName IsNot Nothing) Then
+            Dim workValue As String = String.Empty
+            Dim answerValue As String = String.Empty
 
-            If yWT.Value IsNot Nothing Then
-                _wv1 = yWT.Value
+            If workTitle.Value IsNot Nothing Then
+                workValue = workTitle.Value
             End If
-            If yAT.Value IsNot Nothing Then
-                _wv2 = yAT.Value
+            If answerTitle.Value IsNot Nothing Then
+                answerValue = answerTitle.Value
             End If
 
-            If Not _wv1.Equals(_wv2) Then
+            If Not workValue.Equals(answerValue) Then
                 Return False
             End If
-        ElseIf Not IsExistEither(yWD.LocalName, yAD.LocalName) And (yWD.LocalName IsNot Nothing And yAD.LocalName IsNot Nothing) Then
-            Dim _wv1 As String = String.Empty
-            Dim _wv2 As String = String.Empty
+        ElseIf Not IsExistEither(workDescription.LocalName, answerDescription.LocalName) And (workDescription.LocalName IsNot Nothing And answerDescription.LocalName IsNot Nothing) Then
+            Dim workValue As String = String.Empty
+            Dim answerValue As String = String.Empty
 
-            If yWD.Value IsNot Nothing Then
-                _wv1 = yWD.Value
+            If workDescription.Value IsNot Nothing Then
+                workValue = workDescription.Value
             End If
-            If yAD.Value IsNot Nothing Then
-                _wv2 = yAD.Value
+            If answerDescription.Value IsNot Nothing Then
+                answerValue = answerDescription.Value
             End If
 
-            If Not _wv1.Equals(_wv2) Then
+            If Not workValue.Equals(answerValue) Then
                 Return False
             End If
         Else

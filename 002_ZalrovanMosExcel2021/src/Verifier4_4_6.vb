@@ -82,8 +82,8 @@ Public Class Verifier4_4_6
         End If
 
         ' 3. 誤差範囲
-        Dim workErrorBarsList As ErrorBars = workChartSpace.Descendants(Of ErrorBars).FirstOrDefault()
-        If workErrorBarsList IsNot Nothing Then
+        Dim workErrorBars As ErrorBars = workChartSpace.Descendants(Of ErrorBars).FirstOrDefault()
+        If workErrorBars IsNot Nothing Then
             Return False
         End If
 
@@ -97,8 +97,8 @@ Public Class Verifier4_4_6
         End If
 
         ' Trendline
-        Dim workTrendLineList As Trendline = workChartSpace.Descendants(Of Trendline).FirstOrDefault()
-        If workTrendLineList IsNot Nothing Then
+        Dim workTrendline As Trendline = workChartSpace.Descendants(Of Trendline).FirstOrDefault()
+        If workTrendline IsNot Nothing Then
             Return False
         End If
 

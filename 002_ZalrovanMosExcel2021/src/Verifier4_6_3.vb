@@ -29,9 +29,9 @@ Public Class Verifier4_6_3
         If targetSheetIndex < 0 Then Return False
 
         ' 表示形式の検証
-        Dim tarColumnD = SpreadsheetDocument.GetColumnNumberFromLetter("E")
+        Dim tarColumnE = SpreadsheetDocument.GetColumnNumberFromLetter("E")
         If targetSheetIndex = -1 OrElse AnswerSheetIndex = -1 Then Return False
-        If Not Me.IsSameCellStyle(targetSheetIndex, 4, tarColumnD, AnswerSheetIndex, Me.ExpectedNumberFormats, False) Then Return False
+        If Not Me.IsSameCellStyle(targetSheetIndex, 4, tarColumnE, AnswerSheetIndex, Me.ExpectedNumberFormats, False) Then Return False
 
         Return True
     End Function
