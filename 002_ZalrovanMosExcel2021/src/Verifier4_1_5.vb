@@ -23,9 +23,8 @@ Public Class Verifier4_1_5
 
         If Not workValueAxis.AxisPosition.Val.Value = answerValueAxis.AxisPosition.Val.Value Then Return False
 
-        ' MinAxisValue is cast to DoubleType to read its value. The minimum must match
-        ' exactly, with no tolerance.
-        If Not CType(workValueAxis.Scaling.MinAxisValue, DocumentFormat.OpenXml.Drawing.Charts.DoubleType).Val.Value = CType(answerValueAxis.Scaling.MinAxisValue, DocumentFormat.OpenXml.Drawing.Charts.DoubleType).Val.Value Then Return False
+        ' The minimum must match exactly, with no tolerance.
+        If Not workValueAxis.Scaling.MinAxisValue.Val.Value = answerValueAxis.Scaling.MinAxisValue.Val.Value Then Return False
 
         Return True
     End Function
