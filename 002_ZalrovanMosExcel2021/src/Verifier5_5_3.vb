@@ -24,11 +24,11 @@ Public Class Verifier5_5_3
         End If
 
         'テーブル定義の検証
-        Dim wt As Table = WorkDocument.GetTables(ws).FirstOrDefault(Function(t) t.Reference.Value.Equals(TargetAddress))
+        Dim workTable As Table = WorkDocument.GetTables(ws).FirstOrDefault(Function(t) t.Reference.Value.Equals(TargetAddress))
         ' Both tables are found only by the exact reference A3:D34, so a table covering any
         ' other range is not picked up.
-        Dim at As Table = AnswerDocument.GetTables(aws).FirstOrDefault(Function(t) t.Reference.Value.Equals(TargetAddress))
-        If Not IsSameTableAutoFilter(wt, at, Nothing) Then
+        Dim answerTable As Table = AnswerDocument.GetTables(aws).FirstOrDefault(Function(t) t.Reference.Value.Equals(TargetAddress))
+        If Not IsSameTableAutoFilter(workTable, answerTable, Nothing) Then
             Return False
         End If
 

@@ -18,21 +18,21 @@ Public Class Verifier5_5_4
         Dim aws As Integer = AnswerDocument.GetSheetIndex(TargetSheetName)
 
         ' Only the first picture on the sheet is checked.
-        Dim wp As Picture = WorkDocument.GetPictures(ws).FirstOrDefault
+        Dim workPicture As Picture = WorkDocument.GetPictures(ws).FirstOrDefault
         '図がシートに存在することのチェック
-        If wp Is Nothing Then
+        If workPicture Is Nothing Then
             Return False
         End If
 
-        Dim ap As Picture = AnswerDocument.GetPictures(aws).FirstOrDefault
+        Dim answerPicture As Picture = AnswerDocument.GetPictures(aws).FirstOrDefault
 
         '代替テキストのチェック
-        If wp.NonVisualPictureProperties.NonVisualDrawingProperties.Description Is Nothing Then
+        If workPicture.NonVisualPictureProperties.NonVisualDrawingProperties.Description Is Nothing Then
             Return False
         End If
         ' Equals compares ordinally, so the description must match exactly, including case, spaces
         ' and line breaks.
-        If Not wp.NonVisualPictureProperties.NonVisualDrawingProperties.Description.InnerText.Equals(ap.NonVisualPictureProperties.NonVisualDrawingProperties.Description.InnerText) Then
+        If Not workPicture.NonVisualPictureProperties.NonVisualDrawingProperties.Description.InnerText.Equals(answerPicture.NonVisualPictureProperties.NonVisualDrawingProperties.Description.InnerText) Then
             Return False
         End If
 

@@ -43,16 +43,16 @@ Public Class Verifier5_7_1
 
         ' Rows 5 to 44 are the data rows of column I.
         For rowNumber = 5 To 44
-            Dim workT As New List(Of String)
+            Dim expectedFormulaList As New List(Of String)
             For Each expectedBase In Me.ExpectedFormulaBaseList
                 ' The bases hold no {0} placeholder, so every row expects the same
                 ' structured-reference formulas.
-                workT.Add(String.Format(expectedBase, rowNumber))
+                expectedFormulaList.Add(String.Format(expectedBase, rowNumber))
             Next
-            If Not IsSameFormulaA1(workSheetIndex, rowNumber, SpreadsheetDocument.GetColumnNumberFromLetter("I"), answerSheetIndex, workT) Then
+            If Not IsSameFormulaA1(workSheetIndex, rowNumber, SpreadsheetDocument.GetColumnNumberFromLetter("I"), answerSheetIndex, expectedFormulaList) Then
                 Return False
             End If
-            workT.Clear()
+            expectedFormulaList.Clear()
         Next
 
         'A4:I4の文字列、A45:I45の文字列が同じかどうか。

@@ -62,8 +62,8 @@ Public Class Verifier5_7_3
         Dim myDocument = New DirectoryInfo(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments))
 
         'それを元に、fileNameを作る
-        Dim fileNameWithoutExt As String = fileName + PdfExtension
-        Dim targetFile As New FileInfo(Path.Combine(myDocument.FullName, fileNameWithoutExt))
+        Dim pdfFileName As String = fileName + PdfExtension
+        Dim targetFile As New FileInfo(Path.Combine(myDocument.FullName, pdfFileName))
         ' A missing PDF in the Documents folder fails the check.
         If Not targetFile.Exists Then Return False
 

@@ -42,11 +42,11 @@ Public Class Verifier5_7_4
         ' Each row's formula and F-column border must both match the answer before the next row is
         ' checked.
         For rowNumber = 4 To 8
-            Dim workT As New List(Of String)
+            Dim expectedFormulaList As New List(Of String)
             For Each expectedBase In Me.ExpectedFormulaBaseList
-                workT.Add(String.Format(expectedBase, rowNumber))
+                expectedFormulaList.Add(String.Format(expectedBase, rowNumber))
             Next
-            If Not IsSameFormulaA1(workSheetIndex, rowNumber, condColNumber, answerSheetIndex, workT) Then
+            If Not IsSameFormulaA1(workSheetIndex, rowNumber, condColNumber, answerSheetIndex, expectedFormulaList) Then
                 Return False
             End If
 
@@ -55,7 +55,7 @@ Public Class Verifier5_7_4
                 Return False
             End If
 
-            workT.Clear()
+            expectedFormulaList.Clear()
         Next
 
 
