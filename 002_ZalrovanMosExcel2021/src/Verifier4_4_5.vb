@@ -16,13 +16,13 @@ Public Class Verifier4_4_5
 
         If wsIndex = -1 OrElse asIndex = -1 Then Return False
 
-        Dim result_MergedCell As Boolean = True
+        Dim isSameAllBorders As Boolean = True
         ' Every cell in A1:E8 (8 rows by 5 columns) is compared first. If all match, the task
         ' passes without the fallback.
         For i As Integer = 1 To 8
             For j As Integer = SpreadsheetDocument.GetColumnNumberFromLetter("A") To SpreadsheetDocument.GetColumnNumberFromLetter("E")
                 If Not Me.IsSameCellBorder(wsIndex, i, j, asIndex) Then
-                    result_MergedCell = False
+                    isSameAllBorders = False
                     ' This leaves only the column loop; the remaining rows are still compared, but
                     ' the flag stays False.
                     Exit For
@@ -33,7 +33,7 @@ Public Class Verifier4_4_5
 
         ' The fallback rechecks only A6, B6, C1 to C7 and D6. Cells in the C and D column group
         ' accept a double border where one side has no style.
-        If result_MergedCell = False Then
+        If isSameAllBorders = False Then
 
             If Not Me.IsSameCellBorder(wsIndex, 6, SpreadsheetDocument.GetColumnNumberFromLetter("A"), asIndex) Then Return False
             If Not Me.IsSameCellBorder(wsIndex, 6, SpreadsheetDocument.GetColumnNumberFromLetter("B"), asIndex) Then Return False
