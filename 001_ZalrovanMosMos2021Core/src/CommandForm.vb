@@ -635,9 +635,9 @@ Public Class CommandForm
             If Not IsFirstClick Then Exit Sub
             Debug.WriteLine("WebBrowser初回右クリックを検出")
             ' WM_RBUTTONDOWN
-            User32APIUtility.PostMessage(TargetWebBrowser.Handle, 516UI, IntPtr.Zero, IntPtr.Zero)
+            User32APIUtility.PostMessage(TargetWebBrowser.Handle, User32APIUtility.WindowsMessageCodes.WM_RBUTTONDOWN, IntPtr.Zero, IntPtr.Zero)
             ' WM_RBUTTONUP
-            User32APIUtility.PostMessage(TargetWebBrowser.Handle, 517UI, IntPtr.Zero, IntPtr.Zero)
+            User32APIUtility.PostMessage(TargetWebBrowser.Handle, User32APIUtility.WindowsMessageCodes.WM_RBUTTONUP, IntPtr.Zero, IntPtr.Zero)
             Application.DoEvents()
             ' Posts a right button down (516) and up (517) to the browser with no position, pumps
             ' messages, then shows the menu at the cursor.
