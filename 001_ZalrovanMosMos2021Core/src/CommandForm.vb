@@ -173,7 +173,6 @@ Public Class CommandForm
             ' follows TestManager. It is always hidden in other modes.
             If My.Resources.IsEnabledPreviewPageButtonAtRealModeStarted Then
                 ViewReviewPageLinkLabel.Enabled = True
-                Dim content As RealTestContent = TestManager.Instance.CurrentTestContent
                 ViewReviewPageLinkLabel.Visible = True
             Else
                 ViewReviewPageLinkLabel.Enabled = TestManager.Instance.IsEnabledPreviewPageButton
