@@ -223,7 +223,7 @@ Public Class ReportPanel
 
     End Sub
 
-    Private Sub ViewMovieImageButtonLabel_Load(sender As Object, e As EventArgs) Handles ViewMovieImageButtonLabel.Click
+    Private Sub ViewMovieImageButtonLabel_Click(sender As Object, e As EventArgs) Handles ViewMovieImageButtonLabel.Click
 
         Dim tr = GetCheckedList.FirstOrDefault
         If tr Is Nothing Then
