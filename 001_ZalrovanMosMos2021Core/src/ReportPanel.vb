@@ -151,11 +151,11 @@ Public Class ReportPanel
 
         ' The trailing digits of the id are the task id, so "project2_task15" gives 15. Digits
         ' beyond the Integer range make CInt throw OverflowException.
-        Dim regex_ As New Regex("\d+$", RegexOptions.Singleline)
+        Dim taskIdRegex As New Regex("\d+$", RegexOptions.Singleline)
         Dim idList As New List(Of Integer)
         For Each id In list
 
-            idList.Add(CInt(regex_.Match(id).Value))
+            idList.Add(CInt(taskIdRegex.Match(id).Value))
 
         Next
 
@@ -183,8 +183,8 @@ Public Class ReportPanel
             For Each projectResult In projectResults
                 Dim misstakeTaskResults = projectResult.GetTaskResultRows.Where(Function(tr) Not tr.IsSuccess)
                 Dim results = misstakeTaskResults.OrderBy(Function(tr) tr.TaskRow.Number)
-                For Each trsr In results
-                    trLIst.Add(trsr.TaskRow)
+                For Each taskResult In results
+                    trLIst.Add(taskResult.TaskRow)
                 Next
             Next
         End With
