@@ -25,12 +25,9 @@ Public Class MovieUtility
         ' support applies.
         Dim player As FileInfo = FileUtility.MoviePlayerFileInfo
 
-        Dim targetMovieFileInfo As FileInfo = fi
-        Dim filePath As String = targetMovieFileInfo.FullName
-
         Dim psi As New ProcessStartInfo()
         psi.FileName = player.FullName
-        psi.Arguments = ControlChars.Quote & targetMovieFileInfo.FullName & ControlChars.Quote
+        psi.Arguments = ControlChars.Quote & fi.FullName & ControlChars.Quote
 
         ' WaitForExit below blocks the calling thread until the player closes.
         Using p As Process = Process.Start(psi)
