@@ -13,7 +13,7 @@ Public Class UpdateManager
        Private Sub New()
            ' ServicePointManager settings apply to the whole process. The OR keeps every protocol
            ' already enabled. This runs once, when the shared instance is created.
-           ServicePointManager.SecurityProtocol = (ServicePointManager.SecurityProtocol Or CType(3072, SecurityProtocolType))
+           ServicePointManager.SecurityProtocol = (ServicePointManager.SecurityProtocol Or SecurityProtocolType.Tls12)
        End Sub
 
        Private Shared ReadOnly _instance As New UpdateManager()
