@@ -216,9 +216,6 @@ Public Class UpdateManager
            If UpdateInfoFileInfo.Exists Then
                UpdateInfoFileInfo.Delete()
            End If
-           '定数を変数に変更
-           Dim UpdateInfoFileUrlsTemp As String = UpdateInfoFileUrls
-
            Dim fileUrllist As List(Of String) = Split(UpdateInfoFileUrls, vbCrLf).ToList()
            Try
                ' URLs are tried in order. The first successful download ends the loop, and a
