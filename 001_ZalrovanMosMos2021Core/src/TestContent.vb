@@ -238,16 +238,16 @@ Public Class TestContent
             End If
             projectNumbers.Add(projectRow.Number)
         Next
-        Dim resultIds As New List(Of Integer)
+        Dim testNumbers As New List(Of Integer)
         For Each testRow As MosDataSet.TestRow In DataSource.Test
             ' Random tests are never drawn from, only regular tests.
             If testRow.IsRandomTest Then
                 Continue For
             End If
-            If resultIds.Contains(testRow.Number) Then
+            If testNumbers.Contains(testRow.Number) Then
                 Continue For
             End If
-            resultIds.Add(testRow.Number)
+            testNumbers.Add(testRow.Number)
         Next
         Dim rnd As New Random()
         ' Every number from Min to Max is requested, so the numbers must be contiguous. With
@@ -257,13 +257,13 @@ Public Class TestContent
             ' The upper bound of Next is exclusive, hence +1: with test numbers 1 to 5,
             ' Next(1, 6) yields 1 to 5. Every number in that range needs a test, or First
             ' throws.
-            Dim r As Integer = rnd.Next(resultIds.Min(), resultIds.Max() + 1)
-            Debug.WriteLine("test number:{0}, project number: {1}", r, i)
+            Dim testNumber As Integer = rnd.Next(testNumbers.Min(), testNumbers.Max() + 1)
+            Debug.WriteLine("test number:{0}, project number: {1}", testNumber, i)
             ' Each project number is drawn on its own, so one test may supply several
             ' projects. The result is ordered by project number.
             Dim project As MosDataSet.ProjectRow =
                     DataSource.Test.
-                        First(Function(t) t.Number = r).
+                        First(Function(t) t.Number = testNumber).
                         GetProjectRows.ToList.
                         First(Function(p) p.Number = i)
             projectRows.Add(project)
