@@ -11,8 +11,6 @@ Public Class TabLabel
     Inherits Label
 
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
-        Dim innerWidth = Me.Width - (Me.Padding.Left + Me.Padding.Right)
-
         e.Graphics.SmoothingMode = SmoothingMode.HighQuality
 
         ' 上
