@@ -82,8 +82,7 @@ End Property
             If String.IsNullOrEmpty(colorString) Then
                 colorString = "#87b0b8"
             End If
-            Dim c = ColorTranslator.FromHtml(colorString)
-            BaseColor = c
+            BaseColor = ColorTranslator.FromHtml(colorString)
         End If
         Return BaseColor
     End Function
