@@ -339,9 +339,9 @@ End Function
         Dim assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetEntryAssembly()
         Dim obj = assembly.CreateInstance(GetNamespace() & "." & name)
         If TypeOf obj Is AbstractStartupWorker Then
-            Dim s = CType(obj, AbstractStartupWorker)
-            s.OfficeManager = officeManager
-            Return s
+            Dim worker = CType(obj, AbstractStartupWorker)
+            worker.OfficeManager = officeManager
+            Return worker
         End If
 
         Return Nothing
