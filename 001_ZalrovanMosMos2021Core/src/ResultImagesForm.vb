@@ -46,8 +46,7 @@ Public Class ResultImagesForm
         ' When called off the form's thread, re-enter through Invoke, which waits until Close has
         ' run there.
         If Me.InvokeRequired Then
-            Dim c As New Action(AddressOf InvokeClose)
-            Me.Invoke(c)
+            Me.Invoke(New Action(AddressOf InvokeClose))
         Else
             Me.Close()
         End If
