@@ -203,25 +203,25 @@ Public Class TestPanel
             _menuTestContent.Add(item, New PracticeTestContent(_dataSource, testRow.Id))
             ctxMenu.Items.Add(item)
 
-            Dim item2 As New FlatMenuItem(FlatMenuControl.NewStandardFlatMenuControl)
-            With item2
+            Dim realItem As New FlatMenuItem(FlatMenuControl.NewStandardFlatMenuControl)
+            With realItem
                 .Margin = New Padding(0, 4, 0, 4)
                 .Padding = New Padding(0, 4, 0, 4)
                 AddHandler .Click, AddressOf ModeMenuItem_Clicked
             End With
-            With CType(item2.Control, FlatMenuControl)
+            With CType(realItem.Control, FlatMenuControl)
                 .Text = My.Resources.RealModeName
                 .Image = My.Resources.RealModeIcon
                 .Description = AssemblyUtility.GetResourceText(ResourceNames.ModeForm_RealModeLabel_Text)
             End With
-            _menuTestContent.Add(item2, New RealTestContent(_dataSource, testRow.Id))
-            ctxMenu.Items.Add(item2)
+            _menuTestContent.Add(realItem, New RealTestContent(_dataSource, testRow.Id))
+            ctxMenu.Items.Add(realItem)
 
             ctxMenu.Width = (item.Width + 16)
-            ctxMenu.Height = (item.Height + item2.Height + 3)
+            ctxMenu.Height = (item.Height + realItem.Height + 3)
             ' With two items, the height adds both items' margins: 4, then 4 + 4, plus 3.
-            ctxMenu.Width = (item.Width + Me.Padding.Left + Me.Padding.Right + item.Margin.Left + item.Margin.Right + item2.Margin.Left + item2.Margin.Right + 16)
-            ctxMenu.Height = (item.Height + item2.Height + Me.Padding.Top + Me.Padding.Bottom + item.Margin.Top + item.Margin.Bottom + item2.Margin.Top + item2.Margin.Bottom + 3)
+            ctxMenu.Width = (item.Width + Me.Padding.Left + Me.Padding.Right + item.Margin.Left + item.Margin.Right + realItem.Margin.Left + realItem.Margin.Right + 16)
+            ctxMenu.Height = (item.Height + realItem.Height + Me.Padding.Top + Me.Padding.Bottom + item.Margin.Top + item.Margin.Bottom + realItem.Margin.Top + realItem.Margin.Bottom + 3)
         End If
 
         Return ctxMenu
