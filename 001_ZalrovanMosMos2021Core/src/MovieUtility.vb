@@ -102,12 +102,12 @@ Public Class MovieUtility
                 End If
 
                 Dim applicationName As String = AssemblyUtility.GetCourseName
-                Dim mos2016 As New DirectoryInfo(Path.Combine(movies.FullName, applicationName))
-                If Not mos2016.Exists Then
+                Dim courseDirectory As New DirectoryInfo(Path.Combine(movies.FullName, applicationName))
+                If Not courseDirectory.Exists Then
                     Continue For
                 End If
 
-                Dim movieFilePath As String = Path.Combine(mos2016.FullName, movieFileName)
+                Dim movieFilePath As String = Path.Combine(courseDirectory.FullName, movieFileName)
                 Dim movieFile As New FileInfo(movieFilePath)
                 ' The first drive with the whole folder chain decides the result. If the file
                 ' is missing there, the search ends.
