@@ -25,12 +25,9 @@ Public Class MovieUtility
         ' support applies.
         Dim player As FileInfo = FileUtility.MoviePlayerFileInfo
 
-        Dim targetMovieFileInfo As FileInfo = fi
-        Dim filePath As String = targetMovieFileInfo.FullName
-
         Dim psi As New ProcessStartInfo()
         psi.FileName = player.FullName
-        psi.Arguments = ControlChars.Quote & targetMovieFileInfo.FullName & ControlChars.Quote
+        psi.Arguments = ControlChars.Quote & fi.FullName & ControlChars.Quote
 
         ' WaitForExit below blocks the calling thread until the player closes.
         Using p As Process = Process.Start(psi)
@@ -105,12 +102,12 @@ Public Class MovieUtility
                 End If
 
                 Dim applicationName As String = AssemblyUtility.GetCourseName
-                Dim mos2016 As New DirectoryInfo(Path.Combine(movies.FullName, applicationName))
-                If Not mos2016.Exists Then
+                Dim courseDirectory As New DirectoryInfo(Path.Combine(movies.FullName, applicationName))
+                If Not courseDirectory.Exists Then
                     Continue For
                 End If
 
-                Dim movieFilePath As String = Path.Combine(mos2016.FullName, movieFileName)
+                Dim movieFilePath As String = Path.Combine(courseDirectory.FullName, movieFileName)
                 Dim movieFile As New FileInfo(movieFilePath)
                 ' The first drive with the whole folder chain decides the result. If the file
                 ' is missing there, the search ends.

@@ -13,7 +13,7 @@ Public Class UpdateManager
        Private Sub New()
            ' ServicePointManager settings apply to the whole process. The OR keeps every protocol
            ' already enabled. This runs once, when the shared instance is created.
-           ServicePointManager.SecurityProtocol = (CType(ServicePointManager.SecurityProtocol, SecurityProtocolType) Or CType(3072, SecurityProtocolType))
+           ServicePointManager.SecurityProtocol = (ServicePointManager.SecurityProtocol Or SecurityProtocolType.Tls12)
        End Sub
 
        Private Shared ReadOnly _instance As New UpdateManager()
@@ -216,9 +216,6 @@ Public Class UpdateManager
            If UpdateInfoFileInfo.Exists Then
                UpdateInfoFileInfo.Delete()
            End If
-           '定数を変数に変更
-           Dim UpdateInfoFileUrlsTemp As String = UpdateInfoFileUrls
-
            Dim fileUrllist As List(Of String) = Split(UpdateInfoFileUrls, vbCrLf).ToList()
            Try
                ' URLs are tried in order. The first successful download ends the loop, and a
