@@ -66,10 +66,6 @@ Public Class Shell32APIUtility
     Private Shared Function SHGetStockIconInfo(ByVal siid As UInteger, ByVal uFlags As UInteger, ByRef sii As SHSTOCKICONINFO) As Integer
     End Function
 
-    <DllImport("user32.dll", EntryPoint:="DestroyIcon")>
-    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
-
     ''' <summary>
     ''' Unicode layout: szPath holds 260 UTF-16 characters inline. Field order must match the
     ''' native structure.
@@ -112,7 +108,7 @@ Public Class Shell32APIUtility
         ' FromHandle does not take ownership, so the Icon returned is an owned copy and the
         ' native handle is destroyed here.
         Dim shieldIcon = CType(Icon.FromHandle(sii.hIcon).Clone(), Icon)
-        DestroyIcon(sii.hIcon)
+        User32APIUtility.DestroyIcon(sii.hIcon)
         Return shieldIcon
     End Function
 

@@ -178,7 +178,7 @@ Public Class User32APIUtility
     End Function
 
     <DllImport("user32.dll", EntryPoint:="DestroyIcon")>
-    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    Public Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
     End Function
 
     ''' <summary>
