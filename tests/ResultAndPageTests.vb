@@ -82,8 +82,7 @@ Public Class ResultAndPageTests
 
     <Fact>
     Public Sub InstructionPageHoldsTheHiddenInputsOfItsProjectsTasks()
-        Dim ds As New MosDataSet()
-        ds.ReadXml(FileUtility.GetSourceFileInfo("MosDataSet.xml").FullName)
+        Dim ds = TestData.LoadShippedDataSet()
 
         Using project = DataSetUtility.NewProjectDataSet(ds, 21)
             Dim html = OutputHtml(project, "Instruction.xslt")
